@@ -299,7 +299,7 @@ namespace Enc
 
         private void EsploraDatiDaComando(object par)
         {
-            F.EseguiThreadForm(this, () => {
+            SharedHelpers.EseguiThreadForm(this, () => {
                 var frm = new frmExploreData();
                 // par must be a List<string> with at least one element, and only the first element
                 // is used. An empty list throws.

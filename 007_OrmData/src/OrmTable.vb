@@ -312,7 +312,7 @@ Public MustInherit Class OrmTable
             Dim att = propObj.GetCustomAttributes(GetType(OrmColumnDefinitionAttribute), True).First
             _command &= att.Name & ","
 
-            SetPropertyValue(Me, propObj, _table(0)(GetDbColName(CType(att, OrmColumnDefinitionAttribute), propObj)))
+            SetPropertyValue(Me, propObj, _table.Rows(0)(GetDbColName(CType(att, OrmColumnDefinitionAttribute), propObj)))
         Next
 
         If includeRelatedEntities Then

@@ -37,7 +37,7 @@ namespace UIElement.Forms
 
         public void ImportMessage(string messaggio, string filename)
         {
-            AggiornaImportato(filename, IImport.CurrentImportOperation.Import, messaggio);
+            AggiornaImportato(filename, IImport.CurrentImportOperation.Working, messaggio);
         }
 
         /// <summary>
@@ -296,7 +296,7 @@ namespace UIElement.Forms
 
                         switch (impstate)
                         {
-                            case ImportState.AlreadyImported:
+                            case ImportState.Imported:
                                 // File già importato
                                 ListViewItem lav = lstFileImport.Items.Add(new System.Windows.Forms.ListViewItem(new[] { fi.Name, fi.DirectoryName, "File già importato, impossibile importare", msg }));
                                 // Without this, the per-cell colours and fonts below would be
@@ -308,7 +308,7 @@ namespace UIElement.Forms
                                 lav.SubItems[2].Font = new Font(lav.Font, FontStyle.Bold);
                                 break;
 
-                            case ImportState.Ready:
+                            case ImportState.Ok:
                                 // File ready
                                 lav = lstFileImport.Items.Add(new System.Windows.Forms.ListViewItem(new[] { fi.Name, fi.DirectoryName, "Non importato", "" }));
                                 lav.UseItemStyleForSubItems = false;
@@ -318,7 +318,7 @@ namespace UIElement.Forms
                                 lav.SubItems[2].Font = new Font(lav.Font, FontStyle.Bold);
                                 break;
 
-                            case ImportState.TracciatoKO:
+                            case ImportState.NotImportable:
                                 // The "-" in the ID column keeps this row out of
                                 // FileImportabiliInLista and makes the worker skip it.
                                 lav = lstFileImport.Items.Add(new System.Windows.Forms.ListViewItem(new[] { fi.Name, fi.DirectoryName, "Impossibile importare il file: " + motivo, "-" }));
@@ -472,15 +472,15 @@ namespace UIElement.Forms
                     if (!string.IsNullOrEmpty(ii.IDImport))
                         continue;
 
-                    AggiornaImportato(ii.Path, IImport.CurrentImportOperation.Import);
+                    AggiornaImportato(ii.Path, IImport.CurrentImportOperation.Working);
                     CurrentImport.ExecuteImport(ii.Path);
                     // This reads ErrorsNumber right after the call, so the value must refer to the
                     // file just imported.
-                    AggiornaImportato(ii.Path, CurrentImport.ErrorsNumber > 0 ? IImport.CurrentImportOperation.ErroredImport : IImport.CurrentImportOperation.SuccessImport);
+                    AggiornaImportato(ii.Path, CurrentImport.ErrorsNumber > 0 ? IImport.CurrentImportOperation.CompletedWithErrror : IImport.CurrentImportOperation.CompletedSuccesfully);
                 }
                 catch (Exception ex)
                 {
-                    AggiornaImportato(ii.Path, IImport.CurrentImportOperation.OmittedImport, ex.Message);
+                    AggiornaImportato(ii.Path, IImport.CurrentImportOperation.NotPerformed, ex.Message);
                 }
             }
         }
@@ -510,7 +510,7 @@ namespace UIElement.Forms
         /// </summary>
         private void AggiornaImportato(string fileName, IImport.CurrentImportOperation co, string mess)
         {
-            this.EseguiThreadForm(() =>
+            SharedHelpers.EseguiThreadForm(this, () =>
                 {
                 ListViewItem lvOld = null;
                 foreach (ListViewItem lv in lstFileImport.Items)
@@ -526,7 +526,7 @@ namespace UIElement.Forms
                 {
                     switch (co)
                     {
-                        case IImport.CurrentImportOperation.Import:
+                        case IImport.CurrentImportOperation.Working:
                             // Import in corso
                             if (!string.IsNullOrEmpty(mess.Trim()))
                             {
@@ -541,21 +541,21 @@ namespace UIElement.Forms
 
                             break;
 
-                        case IImport.CurrentImportOperation.SuccessImport:
+                        case IImport.CurrentImportOperation.CompletedSuccesfully:
                             // Import concluso con successo
                             lvOld.SubItems[COL_STATE].Text = "Import completato con successo";
                             lvOld.SubItems[COL_STATE].ForeColor = Color.Green;
 
                             break;
 
-                        case IImport.CurrentImportOperation.ErroredImport:
+                        case IImport.CurrentImportOperation.CompletedWithErrror:
                             // Import terminato con errori
                             lvOld.SubItems[COL_STATE].Text = "Import completato con errori";
                             lvOld.SubItems[COL_STATE].ForeColor = Color.Orange;
 
                             break;
 
-                        case IImport.CurrentImportOperation.OmittedImport:
+                        case IImport.CurrentImportOperation.NotPerformed:
                             // Import fallito
                             lvOld.SubItems[COL_STATE].Text = "Import non riuscito";
                             if (!string.IsNullOrEmpty(mess.Trim()))
@@ -569,7 +569,7 @@ namespace UIElement.Forms
 
                             break;
 
-                        case IImport.CurrentImportOperation.DeleteOldFlow:
+                        case IImport.CurrentImportOperation.CleaningOldImport:
                             // Cancellazione vecchio flusso
                             lvOld.SubItems[COL_STATE].Text = "Cancellazione vecchio flusso in corso...";
                             lvOld.SubItems[COL_STATE].ForeColor = Color.DimGray;

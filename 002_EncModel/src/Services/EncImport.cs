@@ -22,9 +22,9 @@ namespace EncModel.Services
 
         public EncImport() { }
 
-        public ImportState CheckFile(string fileName, string IDImport, string msgErrore)
+        public ImportState CheckFile(string fileName, ref string IDImport, ref string msgErrore)
         {
-            return ImportState.OK;
+            return ImportState.Ok;
         }
 
         public void ExecuteImport(string fileName)

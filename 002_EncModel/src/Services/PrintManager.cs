@@ -43,7 +43,7 @@ namespace EncModel.Services
         {
             ReportFields = GetFields();
 
-            string pageBackgroundPath = Path.Combine(F.ExePath(), @"Print\Layout\");
+            string pageBackgroundPath = Path.Combine(SharedHelpers.ExePath(), @"Print\Layout\");
 
             Model.Frontespizio obj = new Model.Frontespizio(Declarations.DB);
             obj.GetFromDatabase(new Model.Frontespizio() { IDFrontespizio = IDFrontespizio }, true);

@@ -23,7 +23,7 @@ Public Interface IImport
     ''' or it has been already imported
     ''' </returns>
     ''' <remarks></remarks>
-    Function CheckFile(fileName As String, IDImport As String, msgErrore As String) As Utils.ImportState
+    Function CheckFile(fileName As String, ByRef IDImport As String, ByRef msgErrore As String) As Utils.ImportState
 
     ''' <summary>
     ''' Running the import on the file

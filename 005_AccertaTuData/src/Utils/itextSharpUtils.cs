@@ -11,7 +11,7 @@ namespace AccertaTu.Data.Utils
         /// colspan, rowspan and height. vAlign 4 is the value passed by every call site here. A
         /// null bgColor leaves the background unset.
         /// </summary>
-        public static PdfPCell NewPdfCell(string text, int size=8,Font.FontFamily fontFamily=Font.FontFamily.HELVETICA,int fontStyle=0, int hAlign=0, BaseColor bgColor=default, int colspan = -1, int rowspan = -1, int vAlign =4, bool hideBorder=false, float cellHeight=-1)
+        public static PdfPCell NewPdfCell(string text, int size=8,int fontFamily=Font.HELVETICA,int fontStyle=0, int hAlign=0, BaseColor bgColor=default, int colspan = -1, int rowspan = -1, int vAlign =4, bool hideBorder=false, float cellHeight=-1)
         {
             var c = new PdfPCell(new Phrase(text, new Font(fontFamily, size, fontStyle)));
             c.HorizontalAlignment = hAlign;
