@@ -19,7 +19,8 @@ Public Class AccessStandInTests
 
     <Fact>
     Sub EsploraJoinWithConcatIifAndFormat()
-        db.ExecQry("INSERT INTO Intestatario (IDIntestatario,fIDImport,NaturaGiuridica,CFIntestatarioRuolo,Cognome,Nome,DataNascita,CodiceBelfiore,NumeroCivico,LetteraCivico,CodiceBelfioreComuneNascita) VALUES (1,1,1,'RSSMRA80A01H501U','ROSSI','MARIO'," & db.fDate("01/02/1980") & ",'H501',12,'B','F205')")
+        db.ExecQry("INSERT INTO Comuni (codice_catastale,comune) VALUES ('Z404','STATI UNITI')")
+        db.ExecQry("INSERT INTO Intestatario (IDIntestatario,fIDImport,NaturaGiuridica,CFIntestatarioRuolo,Cognome,Nome,DataNascita,CodiceBelfiore,NumeroCivico,LetteraCivico,CodiceBelfioreComuneNascita,AltroRecapitoCodiceBelfiore) VALUES (1,1,1,'RSSMRA80A01H501U','ROSSI','MARIO'," & db.fDate("01/02/1980") & ",'H501',12,'B','F205','Z404')")
         Dim tbl As DataTable = Nothing
         ' The natural-person half of RuoloEsplora.IntestatarioRicercaL290.
         db.ExecQry("  SELECT Intestatario.fIDImport,Intestatario.CodicePartita,Intestatario.CFIntestatarioRuolo,Intestatario.Cognome & ' ' & Intestatario.Nome AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,comNas.comune AS comuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, " &
@@ -31,7 +32,7 @@ Public Class AccessStandInTests
                    " WHERE Intestatario.NaturaGiuridica = 1  AND Intestatario.CFIntestatarioRuolo LIKE  " & db.fStr("%rssmra%") &
                    " AND Intestatario.Cognome & ' ' & Intestatario.Nome  LIKE  " & db.fStr("%ROSSI M%") & " AND Intestatario.fIDImport=" & db.fNum("1") & " ORDER BY 4", tbl)
         Dim r As DataRow = tbl.Rows(0)
-        Assert.Equal("1|ROSSI MARIO|01/02/1980|MILANO|12\B|ROMA (RM)|",
+        Assert.Equal("1|ROSSI MARIO|01/02/1980|MILANO|12\B|ROMA (RM)|STATI UNITI",
                      String.Join("|", r("fIDImport"), r("Denominazione"), r("DataNascita"), r("comuneNascita"), r("Civico"), r("RecapitoComune"), r("AltroRecapitoComune")))
         ' The POSTEL street split (LEFT/RIGHT/INSTR/LEN) and Catasto's share: IIf, FORMAT(CDbl/CDbl*100,'##0.00').
         db.ExecQry("SELECT LEFT(Indirizzo,IIF(INSTR(indirizzo,',')=0,LEN(indirizzo),IIF(INSTR(indirizzo,',')-1>0,INSTR(indirizzo,','),1)-1)) AS Via,RIGHT(Indirizzo,IIF(INSTR(indirizzo,',')=0,0, IIF(LEN(Indirizzo)-INSTR(indirizzo,',') -1>0,LEN(Indirizzo)-INSTR(indirizzo,','),1) -1)) AS Civico, " &
