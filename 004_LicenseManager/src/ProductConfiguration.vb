@@ -237,6 +237,7 @@ Public NotInheritable Class ProductConfiguration
     Public Const CONF_NAME_SQL_PASSWORD As String = "SQLServerPassword"
     Public Const CONF_NAME_ESPORTAZIONEMASSIVAPDF As String = "StampaPDFMassiva"
     Public Const CONF_NAME_CATASTO_ENTERPRISE As String = "Enterprise"
+    Public Const CONF_NAME_SERIALE As String = "Seriale"
 
 #End Region
 

@@ -28,7 +28,7 @@ Public Class frmConfigureConnection
         e.DataRepeaterItem.Controls("lblNonConnesso").Visible = Not e.DataRepeaterItem.Controls("lblConnesso").Visible
 
         ' ImagePath is relative to the folder of the entry assembly.
-        DirectCast(e.DataRepeaterItem.Controls("pbxProductIcon"), PictureBox).BackgroundImage = System.Drawing.Image.FromFile(IO.Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location) & "\" & Connection.ImagePath)
+        DirectCast(e.DataRepeaterItem.Controls("pbxProductIcon"), PictureBox).BackgroundImage = System.Drawing.Image.FromFile((IO.Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location) & "\" & Connection.ImagePath).Replace("\"c, IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub btnSfoglia_Click(sender As Object, e As EventArgs) Handles btnSfoglia.Click

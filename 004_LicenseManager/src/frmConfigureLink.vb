@@ -26,7 +26,7 @@ Public Class frmConfigureLink
 
         ' ImagePath is relative to the executable's folder; a missing file makes Image.FromFile
         ' throw.
-        DirectCast(e.DataRepeaterItem.Controls("pbxProductIcon"), PictureBox).BackgroundImage = Image.FromFile(Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) & "\" & product.ImagePath)
+        DirectCast(e.DataRepeaterItem.Controls("pbxProductIcon"), PictureBox).BackgroundImage = Image.FromFile((Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) & "\" & product.ImagePath).Replace("\"c, Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub btnSfoglia_Click(sender As Object, e As EventArgs) Handles btnSfoglia.Click

@@ -1,0 +1,162 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Reflection.Emit
+Imports LicenseManager
+Imports Microsoft.VisualBasic.PowerPacks
+Imports Microsoft.Win32
+Imports Xunit
+
+''' <summary>
+''' The programs' start (License.Init, License.Check) and LicenseManager's jobs, on a registry key
+''' that the tests own and delete.
+''' </summary>
+Public Class LicenseManagerTests
+    Implements IDisposable
+
+    Const CHIAVE As String = "Software\Misanor\VB.Tests"
+    Const MAIL As String = "uffici@comune.example"
+    Shared ReadOnly cartella As String = AppDomain.CurrentDomain.BaseDirectory
+    Shared ReadOnly avvio As String = Path.Combine(cartella, "Avvio.exe")
+
+    Shared Sub New()
+        ' No exe starts the runner's test domain: running a do-nothing Avvio.exe here makes this
+        ' folder (Config, Images) the entry executable's folder, as beside a program.
+        Dim ab = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("Avvio"), AssemblyBuilderAccess.Save, cartella)
+        Dim tb = ab.DefineDynamicModule("Avvio", "Avvio.exe").DefineType("Avvio")
+        Dim main = tb.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, GetType(Void), Type.EmptyTypes)
+        main.GetILGenerator().Emit(OpCodes.Ret)
+        tb.CreateType()
+        ab.SetEntryPoint(main)
+        ab.Save("Avvio.exe")
+        AppDomain.CurrentDomain.ExecuteAssembly(avvio)
+    End Sub
+
+    Sub New()
+        License.Init(ProductInfo.ProductType.LeggiRuolo)
+        License.CurrentProductInfo.PathConfig = CHIAVE
+        ProductConfiguration.Init()
+    End Sub
+
+    Sub Dispose() Implements IDisposable.Dispose
+        Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
+        ProductSettings.Init()
+    End Sub
+
+    Private Shared Function Seriale(prodotti As String, mail As String, scadenza As Date?) As String
+        Return New SerialInfo With {.ProductIDString = prodotti, .Comune = "Comune di prova", .Mail = mail, .ExpireDate = scadenza}.Cripta()
+    End Function
+
+    ''' <summary>
+    ''' Runs azione, closing each modal window (form or message box) it opens; returns them.
+    ''' </summary>
+    Private Shared Function ChiudendoModali(azione As Action) As List(Of Form)
+        Dim aperte As New List(Of Form)
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not aperte.Contains(x)).ToList
+                                       aperte.Add(f)
+                                       f.DialogResult = DialogResult.Cancel
+                                   Next
+                               End Sub
+            t.Start()
+            azione()
+        End Using
+        Return aperte
+    End Function
+
+    <Fact>
+    Sub SenzaSerialeLAvvioChiedeLAttivazione()
+        Dim esito = True
+        Dim aperte = ChiudendoModali(Sub() esito = License.Check(Nothing))
+        Assert.False(esito)
+        Assert.IsType(Of frmMailSeriale)(aperte.Single)
+    End Sub
+
+    <Fact>
+    Sub SerialeRifiutatoNonVieneSalvato()
+        ' Another product's serial; one of this product with another mail (and expired).
+        For Each s In {Seriale("5", MAIL, Nothing), Seriale("7", "altro@comune.example", Date.Today.AddDays(-1))}
+            Using frm As New frmMailSeriale
+                frm.Show()
+                frm.Controls.Find("txtMail", True)(0).Text = MAIL
+                frm.Controls.Find("txtSeriale", True)(0).Text = s
+                Dim aperte = ChiudendoModali(Sub() DirectCast(frm.Controls.Find("btnConferma", True)(0), Button).PerformClick())
+                Assert.Single(aperte)
+                Assert.NotEqual(DialogResult.OK, frm.DialogResult)
+                Assert.Null(Registry.CurrentUser.OpenSubKey(CHIAVE).GetValue(ProductConfiguration.CONF_NAME_SERIALE))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Sub SerialeScadutoFermaLAvvio()
+        ProductConfiguration.Current.SaveConfiguration(ProductConfiguration.CONF_NAME_SERIALE, Seriale("7", MAIL, Date.Today.AddDays(-1)))
+        Dim backup As Action = Sub() Return
+        Dim esito = True
+        Dim aperte = ChiudendoModali(Sub() esito = License.Check(backup))
+        Assert.False(esito)
+        Assert.Same(backup, DirectCast(aperte.Single, frmSubscription).BackupAction)
+        Assert.Equal("Comune di prova", License.CurrentSerialInfo.Comune)
+    End Sub
+
+    <Fact>
+    Sub LicenzeComunaliEValoriCifrati()
+        Dim key = Registry.CurrentUser.CreateSubKey(CHIAVE)
+        key.SetValue("LicenzaComuni", "10")
+        key.SetValue("NomeComune1", "ROMA") : key.SetValue("NomeDatabase1", "roma.mdb")
+        key.SetValue("NomeComune2", "MILANO") : key.SetValue("NomeDatabase2", "milano.mdb")
+        key.SetValue("GEDATEnterprise", "1")
+        key.SetValue("SQLServerHost", "localhost") : key.SetValue("SQLServerDatabase", "GEDAT")
+        key.SetValue("SQLServerUsername", "utente")
+        key.SetValue("SQLServerPassword", "@!" & SharedUtils.Utils.Crypt.Protect("segreta"))
+        ProductConfiguration.Init()
+        Dim conf = ProductConfiguration.Current
+        Assert.Equal({"ROMA", "MILANO"}, conf.ElencoLicenzeComune.Select(Function(l) l.NomeComune))
+        conf.UtilizzaLicenza("MILANO")
+        Assert.Equal("milano.mdb", conf.NomeDatabase)
+        conf.UtilizzaLicenza("TORINO")
+        Assert.Equal("roma.mdb", conf.NomeDatabase)
+        Assert.Equal("segreta", conf.SQLServerPassword)
+        Assert.Equal("utente", conf.SQLServerUsername)
+        ' The plain username was stored again encrypted, and reads back.
+        Assert.StartsWith("@!", Registry.CurrentUser.OpenSubKey(CHIAVE).GetValue("SQLServerUsername"))
+        ProductConfiguration.Init()
+        Assert.Equal("utente", ProductConfiguration.Current.SQLServerUsername)
+        Assert.Equal(License.BundleType.GedatEnterprise, License.GetLicenseType)
+        key.SetValue("GEDATEnterprise", "0") : key.SetValue("AccertaTU", "1")
+        ProductConfiguration.Init()
+        Assert.Equal(License.BundleType.AnyAdministrator, License.GetLicenseType)
+    End Sub
+
+    <Fact>
+    Sub ComandoAdAltroProdottoPassaPerComandiDat()
+        ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, avvio)
+        Try
+            ProductLink.SendAction(ProductInfo.ProductType.Gedat, New ProductLink.Azione With {.Comando = ProductLink.GEPRA_CMD_RICERCA_INCROCIATA_CF, .Parametri = New List(Of String) From {"RSSMRA80A01H501U", "ROSSI"}}, "utente", "pwd")
+            Dim letta As ProductLink.Azione = Nothing
+            ProductLink.GetAction(letta)
+            Assert.Equal(ProductLink.GEPRA_CMD_RICERCA_INCROCIATA_CF, letta.Comando)
+            Assert.Equal({"RSSMRA80A01H501U", "ROSSI"}, letta.Parametri)
+            ProductLink.SetActionAsRead()
+            ProductLink.GetAction(letta)
+            Assert.Null(letta)
+        Finally
+            File.Delete(Path.Combine(cartella, ProductLink.FILE_COMANDI))
+        End Try
+    End Sub
+
+    <Fact>
+    Sub CollegamentiElencaIProdottiCollegatiConIlPercorso()
+        ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, "/opt/Gedat/Gedat.exe")
+        Using frm As New frmConfigureLink
+            frm.Show()
+            Dim riga = frm.Controls.Find("repConnection", True)(0).Controls.OfType(Of DataRepeaterItem).Single
+            Assert.Equal("GE.DA.T", riga.Controls("lblProductName").Text)
+            Assert.Equal("/opt/Gedat/Gedat.exe", riga.Controls("txtDatabaseExe").Text)
+            Assert.NotNull(DirectCast(riga.Controls("pbxProductIcon"), PictureBox).BackgroundImage)
+            DirectCast(riga.Controls("btnClean"), Button).PerformClick()
+            Assert.Equal("", riga.Controls("txtDatabaseExe").Text)
+            Assert.Equal("", Registry.CurrentUser.OpenSubKey(CHIAVE).GetValue("LinkGedat"))
+        End Using
+    End Sub
+End Class
