@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Reflection.Emit
 Imports LicenseManager
 Imports Microsoft.VisualBasic.PowerPacks
 Imports Microsoft.Win32
@@ -16,20 +14,7 @@ Public Class LicenseManagerTests
     Const CHIAVE As String = "Software\Misanor\VB.Tests"
     Const MAIL As String = "uffici@comune.example"
     Shared ReadOnly cartella As String = AppDomain.CurrentDomain.BaseDirectory
-    Shared ReadOnly avvio As String = Path.Combine(cartella, "Avvio.exe")
-
-    Shared Sub New()
-        ' No exe starts the runner's test domain: running a do-nothing Avvio.exe here makes this
-        ' folder (Config, Images) the entry executable's folder, as beside a program.
-        Dim ab = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("Avvio"), AssemblyBuilderAccess.Save, cartella)
-        Dim tb = ab.DefineDynamicModule("Avvio", "Avvio.exe").DefineType("Avvio")
-        Dim main = tb.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, GetType(Void), Type.EmptyTypes)
-        main.GetILGenerator().Emit(OpCodes.Ret)
-        tb.CreateType()
-        ab.SetEntryPoint(main)
-        ab.Save("Avvio.exe")
-        AppDomain.CurrentDomain.ExecuteAssembly(avvio)
-    End Sub
+    Shared ReadOnly exeAvvio As String = Avvio.Exe
 
     Sub New()
         License.Init(ProductInfo.ProductType.LeggiRuolo)
@@ -130,7 +115,7 @@ Public Class LicenseManagerTests
 
     <Fact>
     Sub ComandoAdAltroProdottoPassaPerComandiDat()
-        ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, avvio)
+        ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, exeAvvio)
         Try
             ProductLink.SendAction(ProductInfo.ProductType.Gedat, New ProductLink.Azione With {.Comando = ProductLink.GEPRA_CMD_RICERCA_INCROCIATA_CF, .Parametri = New List(Of String) From {"RSSMRA80A01H501U", "ROSSI"}}, "utente", "pwd")
             Dim letta As ProductLink.Azione = Nothing
