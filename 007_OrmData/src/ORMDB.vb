@@ -10,6 +10,7 @@ Public Class OrmDb
         Oracle = 1
         SQLServer = 2
         Access = 3
+        SqlCE = 4
     End Enum
 
     Public Delegate Sub LogMethodDelegate(ByVal strQuery As String)
@@ -37,6 +38,8 @@ Public Class OrmDb
                 Case SqlDialect.SQLServer
                     Return "Data Source=" & IP & ";Initial Catalog=" & _
                                 DatabaseName & ";User Id=" & Username & ";Password=" & Password & ";"
+                Case SqlDialect.SqlCE
+                    Return "Data Source=" & DatabaseName & ";Password=" & Password & ";"
 
                 Case Else
                     Throw New NotImplementedException
@@ -82,6 +85,9 @@ Public Class OrmDb
                 If stringa Is Nothing Then Return "''"
                 Return "'" & stringa.Replace("'", "''").Replace("?", "'& chr(63) &'") & "'"
             Case SqlDialect.SQLServer
+                If stringa Is Nothing Then Return "''"
+                Return "'" & stringa.Replace("'", "''") & "'"
+            Case SqlDialect.SqlCE
                 If stringa Is Nothing Then Return "''"
                 Return "'" & stringa.Replace("'", "''") & "'"
             Case Else
@@ -234,6 +240,8 @@ Public Class OrmDb
                 Throw New Exception("Oracle IIf non implementato")
             Case SqlDialect.SQLServer
                 Return "CASE" & " " & " WHEN " & condizione & " THEN " & seVero & " ELSE " & seFalso & " END "
+            Case SqlDialect.SqlCE
+                Return "CASE" & " " & " WHEN " & condizione & " THEN " & seVero & " ELSE " & seFalso & " END "
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -273,6 +281,16 @@ Public Class OrmDb
                         strBase &= str(i)
                     Else
                         strBase &= ValueIfNull("CAST(" & str(i) & " AS VARCHAR(1000))", "''", True)
+                    End If
+                    If i < str.Length - 1 Then strBase &= " + "
+                Next
+            Case SqlDialect.SqlCE
+                'SQL CE ha solo tipi testo Unicode (NVARCHAR)
+                For i As Integer = 0 To str.Length - 1
+                    If str(i).Trim.StartsWith("'") And str(i).Trim.EndsWith("'") Then
+                        strBase &= str(i)
+                    Else
+                        strBase &= ValueIfNull("CAST(" & str(i) & " AS NVARCHAR(1000))", "''", True)
                     End If
                     If i < str.Length - 1 Then strBase &= " + "
                 Next
@@ -406,6 +424,9 @@ Public Class OrmDb
                 Throw New Exception("Oracle formattazione data non è gestito")
             Case SqlDialect.SQLServer
                 Return "'" & data.ToString.Replace(".", ":").Replace("'", "''") & "'"
+            Case SqlDialect.SqlCE
+                'formato canonico ODBC, indipendente dalla lingua
+                Return "'" & CDate(data.ToString.Replace(".", ":")).ToString("yyyy-MM-dd HH:mm:ss") & "'"
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -438,6 +459,8 @@ Public Class OrmDb
                 Throw New Exception("Oracle formattazione data non è gestito")
             Case SqlDialect.SQLServer
                 Return "'" & data.ToString.Replace(".", ":").Replace("'", "''") & "'"
+            Case SqlDialect.SqlCE
+                Return "'" & CDate(data.ToString.Replace(".", ":")).ToString("yyyy-MM-dd HH:mm:ss") & "'"
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -462,6 +485,12 @@ Public Class OrmDb
                 SqlCommand.CommandTimeout = MAX_TIMEOUT_SQL
                 SqlCommand.ExecuteNonQuery()
                 sqlconn.Close()
+            Case SqlDialect.SqlCE
+                Dim sqlconn As New SqlServerCe.SqlCeConnection(ConnectionString)
+                sqlconn.Open()
+                Dim SqlCommand As New SqlServerCe.SqlCeCommand(sql, sqlconn)
+                SqlCommand.ExecuteNonQuery()
+                sqlconn.Close()
         End Select
         If EnableLog Then LogMethod.Invoke(sql)
     End Sub
@@ -483,6 +512,10 @@ Public Class OrmDb
                 SqlCommand.Transaction = transazioneUtilizzare
                 Dim dr As SqlClient.SqlDataReader = SqlCommand.ExecuteReader()
                 Return dr
+            Case SqlDialect.SqlCE
+                Dim SqlCommand As New SqlServerCe.SqlCeCommand(sql, connessioneUtilizzare)
+                SqlCommand.Transaction = transazioneUtilizzare
+                Return SqlCommand.ExecuteReader()
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -519,6 +552,18 @@ Public Class OrmDb
                     Dim sqladapter As New SqlClient.SqlDataAdapter(sql, connessioneUtilizzare)
                     sqladapter.SelectCommand.Transaction = transazioneUtilizzare
                     sqladapter.SelectCommand.CommandTimeout = MAX_TIMEOUT_SQL
+                    sqladapter.Fill(tbl)
+                End If
+            Case SqlDialect.SqlCE
+                If connessioneUtilizzare Is Nothing Then
+                    Dim sqlconn As New SqlServerCe.SqlCeConnection(ConnectionString)
+                    sqlconn.Open()
+                    Dim sqladapter As New SqlServerCe.SqlCeDataAdapter(sql, sqlconn)
+                    sqladapter.Fill(tbl)
+                    sqlconn.Close()
+                Else
+                    Dim sqladapter As New SqlServerCe.SqlCeDataAdapter(sql, connessioneUtilizzare)
+                    sqladapter.SelectCommand.Transaction = transazioneUtilizzare
                     sqladapter.Fill(tbl)
                 End If
         End Select
@@ -770,6 +815,10 @@ Public Class OrmDb
                 Dim sqlconn As New SqlClient.SqlConnection(ConnectionString)
                 sqlconn.Open()
                 Return sqlconn
+            Case SqlDialect.SqlCE
+                Dim sqlconn As New SqlServerCe.SqlCeConnection(ConnectionString)
+                sqlconn.Open()
+                Return sqlconn
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -790,6 +839,9 @@ Public Class OrmDb
             Case SqlDialect.SQLServer
                 Dim SqlCommand As New SqlClient.SqlCommand(sql, conn, trans)
                 SqlCommand.CommandTimeout = MAX_TIMEOUT_SQL
+                SqlCommand.ExecuteNonQuery()
+            Case SqlDialect.SqlCE
+                Dim SqlCommand As New SqlServerCe.SqlCeCommand(sql, conn, trans)
                 SqlCommand.ExecuteNonQuery()
             Case Else
                 Throw New NotImplementedException("ExecQry")
