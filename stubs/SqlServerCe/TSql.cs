@@ -20,7 +20,7 @@ namespace System.Data.SqlServerCe
         }
 
         // A token: blanks and comments before it, then a literal, a (dotted) name, a number or one symbol.
-        static readonly Regex Token = new Regex(@"\G(?:\s|--[^\n]*|/\*[\s\S]*?\*/)*(?<v>'(?:[^']|'')*'|(?:[^\W\d]\w*|\[[^\]]*\]|""[^""]*"")(?:\.(?:[^\W\d]\w*|\[[^\]]*\]|""[^""]*""|\*))*|\d*\.?\d+(?:[eE][-+]?\d+)?|[<>!]=|<>|.|$)");
+        static readonly Regex Token = new Regex(@"\G(?:\s|--[^\n]*|/\*[\s\S]*?\*/)*(?<v>'(?:[^']|'')*'|(?:@?[^\W\d]\w*|\[[^\]]*\]|""[^""]*"")(?:\.(?:[^\W\d]\w*|\[[^\]]*\]|""[^""]*""|\*))*|\d*\.?\d+(?:[eE][-+]?\d+)?|[<>!]=|<>|.|$)");
         static readonly HashSet<string> Parole = new HashSet<string>(StringComparer.OrdinalIgnoreCase) { "SELECT", "FROM", "WHERE", "AND", "OR", "NOT", "ON", "WHEN", "THEN", "ELSE", "CASE", "BY", "IS", "IN", "LIKE", "BETWEEN", "SET", "VALUES", "AS", "JOIN", "HAVING", "UNION", "ALL", "DISTINCT", "EXISTS", "TOP", "INTO", "ESCAPE" };
 
         /// <summary>Turns each binary `a + b` into PIU(a, b); `*`, `/`, `%` bind tighter, `+`/`-` group from the left.</summary>
@@ -49,7 +49,7 @@ namespace System.Data.SqlServerCe
 
         // Whether token j can end an operand (a name, a literal, a number, `)` or END).
         static bool Operando(List<string> v, int j) =>
-            v[j] == ")" || v[j].Length > 0 && (char.IsLetterOrDigit(v[j][0]) || "'[\"_.".IndexOf(v[j][0]) >= 0) && !Parole.Contains(v[j]);
+            v[j] == ")" || v[j].Length > 0 && (char.IsLetterOrDigit(v[j][0]) || "'[\"_.@".IndexOf(v[j][0]) >= 0) && !Parole.Contains(v[j]);
 
         static bool Funzione(List<string> v, int j) => j >= 0 && v[j].Length > 0 && char.IsLetter(v[j][0]) && !Parole.Contains(v[j]);
 
