@@ -162,7 +162,7 @@ namespace EncModel.Services
             //va messo per primo
             Image model = Image.GetInstance(pageBackground);
             model.SetAbsolutePosition(0, 0);
-            model.ScaleAbsolute(PageSize.A4);
+            model.ScaleAbsolute(PageSize.A4.Width, PageSize.A4.Height);
             doc.Add(model);
         }
 
