@@ -36,7 +36,9 @@ namespace Enc
             fswComandi.Path = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location);
             // Handles a command file already written before the watcher existed, since the watcher
             // only reports later LastWrite changes. Path is set on the line above so that
-            // Comandi.dat is watched in the executable's folder.
+            // Comandi.dat is watched in the executable's folder. The handle is made first, so that the command's
+            // thread hands its window over to this (UI) thread, as it does for later commands.
+            CreateHandle();
             fswComandi_Changed(fswComandi, new FileSystemEventArgs(WatcherChangeTypes.Changed, Path.GetDirectoryName(Assembly.GetEntryAssembly().Location), "Comandi.dat"));
         }
 
@@ -77,7 +79,7 @@ namespace Enc
 
         private void btnSuggerimenti_Click(object sender, EventArgs e)
         {
-            System.Diagnostics.Process.Start("http://www.associazione.example/index.php?option=com_resource&view=article&article=19143&Itemid=353");
+            System.Diagnostics.Process.Start("xdg-open", "http://www.associazione.example/index.php?option=com_resource&view=article&article=19143&Itemid=353");
         }
 
         #endregion
@@ -97,7 +99,8 @@ namespace Enc
                 RisorseGlobali.frmLogIn.Visible = true;
                 return;
             }
-            Application.Exit();
+            // Application.Exit closes every form again (ApplicationExitCall): under Mono that raises this event anew.
+            if (e.CloseReason != CloseReason.ApplicationExitCall) Application.Exit();
         }
 
         #endregion
@@ -119,7 +122,7 @@ namespace Enc
         private void mnuFileBackupDatabase_Click(object sender, EventArgs e)
         {
             var frm = new frmBackup();
-            frm.Init(ProductInfo.ProductType.Enc);
+            frm.Init(ProductInfo.ProductType.EntiNonCommerciali);
             frm.ShowDialog();
         }
 
@@ -127,7 +130,7 @@ namespace Enc
         {
             // Opens the parent of the folder that holds the database file, e.g. C:\Dati\Enc\db.mdf
             // opens C:\Dati.
-            System.Diagnostics.Process.Start(new DirectoryInfo(Path.GetDirectoryName(ProductConfiguration.Current.NomeDatabase)).Parent.FullName);
+            System.Diagnostics.Process.Start("xdg-open", "\"" + new DirectoryInfo(Path.GetDirectoryName(ProductConfiguration.Current.NomeDatabase)).Parent.FullName + "\"");
         }
 
         private void mnuInfoVersione_Click(object sender, EventArgs e)
@@ -254,8 +257,9 @@ namespace Enc
             catch (Exception ex)
             {
                 MessageBox.Show("La procedura di applicazione degli aggiornamenti non è riuscita, il software verrà chiuso, dettagli:" + ex.Message);
-                // Any failure while applying updates closes the application.
-                Application.Exit();
+                // Any failure while applying updates closes the application (at once: under Mono Application.Exit,
+                // called while frmMain is being shown, disposes it under its Show).
+                Environment.Exit(1);
             }
         }
 
