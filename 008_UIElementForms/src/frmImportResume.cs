@@ -29,6 +29,7 @@ namespace UIElement.Forms
         private void InitializeImports()
         {
             grdResume.DataSource = imp.ImportResume();
+            lblNumeroFlussiImportati.Text = grdResume.Rows.Count.ToString();
             foreach (ImportResumeColum col in imp.ImportResumeDisplayColumns)
             {
                 // Each Name must match a column generated from the data, or the indexer fails.
