@@ -5,13 +5,11 @@ using System.Reflection.Emit;
 
 namespace CSharp.Tests
 {
-    /// <summary>
-    /// No exe starts the runner's test domain (GetEntryAssembly is null): Cartella runs once a do-nothing Avvio.exe
-    /// written in the test folder, which so becomes the entry executable's folder (Config), as Enc.exe's is.
-    /// </summary>
+    // No exe starts the runner's test domain (GetEntryAssembly is null): reading Exe runs once a do-nothing Avvio.exe
+    // written in the test folder, which so becomes the entry executable's folder (Print\Layout), as beside Enc.exe.
     static class Avvio
     {
-        public static readonly string Cartella = Esegui();
+        public static readonly string Exe = Esegui();
 
         static string Esegui()
         {
@@ -24,7 +22,7 @@ namespace CSharp.Tests
             ab.SetEntryPoint(main);
             ab.Save("Avvio.exe");
             AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(cartella, "Avvio.exe"));
-            return cartella;
+            return Path.Combine(cartella, "Avvio.exe");
         }
     }
 }

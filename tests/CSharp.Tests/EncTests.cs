@@ -17,12 +17,12 @@ namespace CSharp.Tests
 {
     // Enc's jobs behind the licence check (License.Init as Main does, no License.Check), on a registry key and
     // a database that the tests own and delete.
-    [Collection("Enc")]
+    [Collection("Declarations")]
     public class EncTests : IDisposable
     {
         const string CHIAVE = @"Software\Misanor\CSharp.Tests";
         const string CF = "80012345678";
-        static readonly string cartella = Avvio.Cartella;
+        static readonly string cartella = Path.GetDirectoryName(Avvio.Exe);
         readonly List<string> database = new List<string>();
 
         public EncTests()
@@ -233,7 +233,4 @@ namespace CSharp.Tests
             }
         }
     }
-
-    [CollectionDefinition("Enc", DisableParallelization = true)]
-    public class EncCollection { }
 }
