@@ -197,10 +197,10 @@ Public Class RuoloEsplora
         Dim d_campi As String
 
         ' The two cross-check columns are added to the SELECT only when ProductConnectionIsValid
-        ' returns True for ACCERTAMENTO_ANCI. Callers must not expect INCROCIOCF or
+        ' returns True for LeggiTarsu. Callers must not expect INCROCIOCF or
         ' INCROCIOINDIRIZZO otherwise. The filtroIncrocio and filtroCatDatiMetriciTARSU conditions
         ' are still added to the WHERE in either case.
-        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
             d_campi = ",IIF(INCROCIOCODFISC='S','SI','') AS INCROCIOCF,INCROCIOINDIRIZZO"
         Else
             d_campi = ""
@@ -306,7 +306,7 @@ Public Class RuoloEsplora
 
         Dim d_campi As String
 
-        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
             d_campi = ",IIF(INCROCIOCODFISC='S','SI','') AS INCROCIOCF,INCROCIOINDIRIZZO"
         Else
             d_campi = ""
@@ -765,9 +765,9 @@ Public Class RuoloEsplora
             '------------------------
             'Metrici TARSU (se presenti)
             '------------------------
-            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
                 ' The TARSU section appears only when ProductConnectionIsValid returns True for
-                ' ACCERTAMENTO_ANCI. It is searched by codFisc alone, across all imports.
+                ' LeggiTarsu. It is searched by codFisc alone, across all imports.
                 objTarsu = New Tarsu
 
                 txt.WriteLine("<br><b>-DATI METRICI TARSU:</b><br>")
@@ -1066,7 +1066,7 @@ Public Class RuoloEsplora
             '------------------------
             'Metrici TARSU (se presenti)
             '------------------------
-            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
                 objTarsu = New Tarsu
 
                 txt.WriteLine("<br><b>-DATI METRICI TARSU:</b><br>")

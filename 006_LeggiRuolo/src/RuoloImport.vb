@@ -109,7 +109,7 @@ Public Class RuoloImport
 
     Public Sub EseguiImportPostel(ByVal pathFile As String, ByVal carPrefisso As String, ByVal carPostFisso As String)
 
-        Dim DBC As Common.DbConnection = DB.OttieniConnesione
+        Dim DBC As Common.DbConnection = DB.GetNewConnection
         Dim Wb As NExcel.Workbook
         Dim T As Common.DbTransaction = DBC.BeginTransaction
         Dim IDImport As String
@@ -257,7 +257,7 @@ Public Class RuoloImport
 
     Public Sub EseguiImport(ByVal pathFile As String)
 
-        Dim DBC As Common.DbConnection = DB.OttieniConnesione
+        Dim DBC As Common.DbConnection = DB.GetNewConnection
         Dim T As Common.DbTransaction = DBC.BeginTransaction
         Dim IDImport As String
 
@@ -312,7 +312,7 @@ Public Class RuoloImport
 
                         ' VALIDAZIONI Campi particolari
                         If NomeTabella = RuoloImport.RECORD_N4_DATI_CONTABILI_TABELLA And Campo.Nome = RuoloImport.RECORD_N4_DATA_ORDINANZA_CAMPO Then
-                            If Fn.IsDate(Campo.OttieniValore(Riga), Fn.FormatoData.GGMMAA) = False And Campo.OttieniValore(Riga).Trim <> "" Then
+                            If Fn.IsDate(Campo.OttieniValore(Riga), Fn.FormatoData.GGMMAA20) = False And Campo.OttieniValore(Riga).Trim <> "" Then
                                 Exit For
                             End If
                         End If

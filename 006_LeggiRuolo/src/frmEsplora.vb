@@ -21,7 +21,7 @@ Public Class frmEsplora
     ''' This overload fills the code and name filters before the dialog opens. No search starts
     ''' until the user presses CERCA.
     ''' </summary>
-    Overloads Function ShowDialog(ByVal own As Form, ByVal cfPiva As String, ByVal denominazione As String) As DialogResult
+    Overloads Function ShowDialog(ByVal own As Form, Optional ByVal cfPiva As String = "", Optional ByVal denominazione As String = "") As DialogResult
 
         txtFiltroIntestatarioCodiceFiscale.Text = cfPiva
         txtFiltroIntestatarioDenominazione.Text = denominazione
@@ -861,7 +861,7 @@ Public Class frmEsplora
 
             ' The action is sent with the current user's credentials to the linked product. Any
             ' exception, including one from a missing cell, ends up in the message below.
-            LicenseManager.ProductLink.SendAction(LicenseManager.ProductInfo.ProductType.SicrawebPublic, azione, Sicurezza.Username, Sicurezza.Password)
+            LicenseManager.ProductLink.SendAction(LicenseManager.ProductInfo.ProductType.Gedat, azione, Sicurezza.Username, Sicurezza.Password)
 
         Catch ex As Exception
             ' The menu is hidden first so it does not stay open over the message box.

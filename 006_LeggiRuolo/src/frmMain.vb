@@ -80,7 +80,7 @@ Public Class frmMain
                 menu.Text = licenza.NomeComune
                 menu.Tag = licenza
 
-                If Dichiarazioni.DB.NomeDataBase = licenza.NomeDataBase Then
+                If Dichiarazioni.DB.DatabaseName = licenza.NomeDataBase Then
                     menu.Checked = True
                     ' Called directly because the Click handler is only attached on the next line,
                     ' so this selection does not go through the event. It unchecks only the items
@@ -130,11 +130,12 @@ Public Class frmMain
     End Sub
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Only the Logout button sets Disconnetti, so closing from the menu or the window ends the
-        ' whole application.
+        ' whole application: closing the hidden login form, the main form, ends the message loop
+        ' (Application.Exit here would raise FormClosing again under Mono).
         If Disconnetti Then
             RisorseGlobali.frmLogIn.Visible = True
         Else
-            Application.Exit()
+            RisorseGlobali.frmLogIn.Close()
         End If
     End Sub
 #End Region
@@ -251,6 +252,30 @@ Public Class frmMain
     End Sub
 
 #Region "Thread"
+
+    ''' <summary>
+    ''' Until the form closes, reads the newest command that another product wrote in Comandi.dat,
+    ''' marks it read and hands it to its EvadiRuolo_CMD_* method on a thread of its own, so that
+    ''' the commands go on being read while the window it opens is shown.
+    ''' </summary>
+    Private Sub bckComandi_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bckComandi.DoWork
+        Dim azione As LicenseManager.ProductLink.Azione = Nothing
+        Do Until Me.IsDisposed
+            LicenseManager.ProductLink.GetAction(azione)
+            If azione IsNot Nothing Then
+                LicenseManager.ProductLink.SetActionAsRead()
+                Select Case azione.Comando
+                    Case LicenseManager.ProductLink.RUOLO_CMD_ESPLORA_DATI_CF
+                        AvviaThread(AddressOf EvadiRuolo_CMD_ESPLORA_DATI_CF, azione.Parametri)
+                    Case LicenseManager.ProductLink.RUOLO_CMD_ESPLORA_DATI_DENOMINAZIONE
+                        AvviaThread(AddressOf EvadiRuolo_CMD_ESPLORA_DATI_DENOMINAZIONE, azione.Parametri)
+                    Case LicenseManager.ProductLink.RUOLO_CMD_APRI
+                        AvviaThread(AddressOf EvadiRuolo_CMD_APRI, azione.Parametri)
+                End Select
+            End If
+            System.Threading.Thread.Sleep(500)
+        Loop
+    End Sub
 
     Public Sub EvadiRuolo_CMD_ESPLORA_DATI_CF(ByVal par As Object)
         If Me.InvokeRequired Then

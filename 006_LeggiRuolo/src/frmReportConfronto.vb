@@ -179,7 +179,7 @@ Public Class frmReportConfronto
         ' with the same name.
         PdfWriter.GetInstance(pdfDoc, New FileStream(nomeFile, FileMode.Create))
         pdfDoc.Open()
-        Dim light As New iTextSharp.text.Color(System.Drawing.Color.LightGray)
+        Dim light As New iTextSharp.text.BaseColor(System.Drawing.Color.LightGray)
 
         If filtroTipoDati = TipoExport.EsistentiSoloSuLeggiRuolo Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu Then
             ' This is loaded only for the two modes that compare CFs. In the other modes it stays
@@ -241,7 +241,7 @@ Public Class frmReportConfronto
                     ' needs one cell in each block and a higher column count.
                     Dim tableIntestatario As New iTextSharp.text.Table(9)
                     With tableIntestatario
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -279,7 +279,7 @@ Public Class frmReportConfronto
 
                     Dim tableTributi As New iTextSharp.text.Table(6)
                     With tableTributi
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -312,14 +312,14 @@ Public Class frmReportConfronto
                     ' Buildings are added only in modes that include Tarsu data, and only while
                     ' the Tarsu product connection is valid. VB And evaluates both sides, so the
                     ' connection check runs for every holder whatever the mode.
-                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.Tarsu) Then
+                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
 
                         ' Buildings are matched on the holder's CF alone.
                         dtFabbricati = ta.SoggettiFabbricatiRicerca(dt.Rows(cont)("CFIntestatarioRuolo").ToString)
 
                         Dim tableFabbricati As New iTextSharp.text.Table(18)
                         With tableFabbricati
-                            .WidthPercentage = 100
+                            .Width = 100
                             .Cellspacing = 0
                             .Cellpadding = 2
                             .BorderWidth = 0.5
@@ -421,7 +421,7 @@ Public Class frmReportConfronto
         pdfDoc.SetPageSize(PageSize.A4.Rotate)
         PdfWriter.GetInstance(pdfDoc, New FileStream(nomeFile, FileMode.Create))
         pdfDoc.Open()
-        Dim light As New iTextSharp.text.Color(System.Drawing.Color.LightGray)
+        Dim light As New iTextSharp.text.BaseColor(System.Drawing.Color.LightGray)
 
         Dim dtFabbricati, dtSoggetto As DataTable
         dtSoggetto = ta.SoggettiRicerca("", "", "", "", "", "", "")
@@ -454,7 +454,7 @@ Public Class frmReportConfronto
                 If ok Then
                     Dim tableIntestatario As New iTextSharp.text.Table(5)
                     With tableIntestatario
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -485,7 +485,7 @@ Public Class frmReportConfronto
 
                     Dim tableFabbricati As New iTextSharp.text.Table(18)
                     With tableFabbricati
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -578,7 +578,7 @@ Public Class frmReportConfronto
         pdfDoc.SetMargins(10, 10, 10, 10)
         PdfWriter.GetInstance(pdfDoc, New FileStream(nomeFile, FileMode.Create))
         pdfDoc.Open()
-        Dim light As New iTextSharp.text.Color(System.Drawing.Color.LightGray)
+        Dim light As New iTextSharp.text.BaseColor(System.Drawing.Color.LightGray)
 
         ' This is loaded only for the two modes that compare CFs; otherwise it stays Nothing and
         ' is not read.
@@ -624,7 +624,7 @@ Public Class frmReportConfronto
 
                     Dim tableIntestatario As New iTextSharp.text.Table(6)
                     With tableIntestatario
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -657,7 +657,7 @@ Public Class frmReportConfronto
 
                     Dim tableTributi As New iTextSharp.text.Table(6)
                     With tableTributi
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -688,13 +688,13 @@ Public Class frmReportConfronto
 
                     ' The same condition as in PdfRuoloL290: the connection check is evaluated for
                     ' every holder.
-                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.Tarsu) Then
+                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
 
                         dtFabbricati = ta.SoggettiFabbricatiRicerca(dt.Rows(cont)("CODFISC").ToString)
 
                         Dim tableFabbricati As New iTextSharp.text.Table(18)
                         With tableFabbricati
-                            .WidthPercentage = 100
+                            .Width = 100
                             .Cellspacing = 0
                             .Cellpadding = 2
                             .BorderWidth = 0.5
@@ -788,7 +788,7 @@ Public Class frmReportConfronto
         pdfDoc.SetPageSize(PageSize.A4.Rotate)
         PdfWriter.GetInstance(pdfDoc, New FileStream(nomeFile, FileMode.Create))
         pdfDoc.Open()
-        Dim light As New iTextSharp.text.Color(System.Drawing.Color.LightGray)
+        Dim light As New iTextSharp.text.BaseColor(System.Drawing.Color.LightGray)
 
         Dim dtFabbricati, dtSoggetto As DataTable
         dtSoggetto = ta.SoggettiRicerca("", "", "", "", "", "", "")
@@ -821,7 +821,7 @@ Public Class frmReportConfronto
                 If ok Then
                     Dim tableIntestatario As New iTextSharp.text.Table(5)
                     With tableIntestatario
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -846,7 +846,7 @@ Public Class frmReportConfronto
 
                     Dim tableFabbricati As New iTextSharp.text.Table(18)
                     With tableFabbricati
-                        .WidthPercentage = 100
+                        .Width = 100
                         .Cellspacing = 0
                         .Cellpadding = 2
                         .BorderWidth = 0.5
@@ -1614,7 +1614,7 @@ Public Class frmReportConfronto
                     Next
 
                     ' VB And evaluates both sides, so the connection check runs for every holder.
-                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.Tarsu) Then
+                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
 
 
                         dtFabbricati2 = ta.SoggettiFabbricatiRicerca(dt.Rows(cont)("CODFISC").ToString)
@@ -2030,7 +2030,7 @@ Public Class frmReportConfronto
                     Next
 
                     ' VB And evaluates both sides, so the connection check runs for every holder.
-                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.Tarsu) Then
+                    If (filtroTipoDati = TipoExport.Tutto Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu) And LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
 
 
                         dtFabbricati2 = ta.SoggettiFabbricatiRicerca(dt.Rows(cont)("CFIntestatarioRuolo").ToString)
@@ -2275,7 +2275,7 @@ Public Class frmReportConfronto
     ''' 0 the four per-side widths apply instead, and they default to 0, so cells draw no border of
     ''' their own.
     ''' </summary>
-    Function NewCell(ByVal text As String, Optional ByVal size As Integer = 7, Optional ByVal bold As Boolean = False, Optional ByVal color As iTextSharp.text.Color = Nothing, Optional ByVal OrzAlign As Integer = 0, Optional ByVal VerAlign As Integer = 4, Optional ByVal colspan As Integer = 0, Optional ByVal rowspan As Integer = 0, Optional ByVal bCell As Integer = 0, Optional ByVal bTop As Integer = 0, Optional ByVal bLeft As Integer = 0, Optional ByVal bRight As Integer = 0, Optional ByVal bBottom As Integer = 0, Optional ByVal corsivo As Boolean = False, Optional ByVal borderColorBottom As Boolean = False) As Cell
+    Function NewCell(ByVal text As String, Optional ByVal size As Integer = 7, Optional ByVal bold As Boolean = False, Optional ByVal color As iTextSharp.text.BaseColor = Nothing, Optional ByVal OrzAlign As Integer = 0, Optional ByVal VerAlign As Integer = 4, Optional ByVal colspan As Integer = 0, Optional ByVal rowspan As Integer = 0, Optional ByVal bCell As Integer = 0, Optional ByVal bTop As Integer = 0, Optional ByVal bLeft As Integer = 0, Optional ByVal bRight As Integer = 0, Optional ByVal bBottom As Integer = 0, Optional ByVal corsivo As Boolean = False, Optional ByVal borderColorBottom As Boolean = False) As Cell
 
         Dim cella As New Cell(MyFont(text, size, bold, corsivo))
 
@@ -2296,7 +2296,7 @@ Public Class frmReportConfronto
             End If
 
             If borderColorBottom Then
-                .BorderColorTop = New iTextSharp.text.Color(System.Drawing.Color.Red)
+                .BorderColorTop = New iTextSharp.text.BaseColor(System.Drawing.Color.Red)
             End If
 
         End With

@@ -54,7 +54,7 @@ Public Class frmRiepilogoFlussi
     'carica il riepilogo flussi importati
     Public Sub CaricaRiepilogoTarsu()
         ' Without the licence the grid stays empty and the label keeps its designer value "0".
-        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.PRODUCT_TARSU) Then
+        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
             Dim mgrFlussi As New Tarsu
             Fn.GrigliaRiempi(grdRiepilogoFlussoTarsu, mgrFlussi.OttieniRiepilogoFlussi)
             lblNumeroFlussiImportatiTarsu.Text = grdRiepilogoFlussoTarsu.Rows.Count.ToString

@@ -72,8 +72,8 @@ Public Class frmSincronizzaTarsuRuolo
             Dim tabIncroci As New Tarsu
             Dim dtIncroci As DataTable = tabIncroci.SoggettiOttieniCodiceFiscalePIVA
             Dim fabbTotali As Integer = tabIncroci.FabbricatiConteggio()
-            Dim CNDB As DbConnection = DB.OttieniConnesione()
-            Dim CNDBT As DbConnection = DBTarsu.OttieniConnesione()
+            Dim CNDB As DbConnection = DB.GetNewConnection()
+            Dim CNDBT As DbConnection = DBTarsu.GetNewConnection()
 
             'svuoto i valori presenti 
             Dim sqlStr As String = " UPDATE Intestatario SET INCROCIOCODFISC=NULL,INCROCIO_CAT_DATI_METRICI=NULL"

@@ -59,6 +59,9 @@ CREATE TABLE PosteRate (IDPosteRate INTEGER, fIDimport INTEGER, fIDRigaPoste INT
     XRATA DOUBLE, SCADE DATETIME, FlagRataTotale VARCHAR(1) COLLATE NOCASE);
 CREATE TABLE Sincronizzazione (NumeroRecordSoggettiTarsu INTEGER, NumeroRecordFabbricatiTarsu INTEGER);
 INSERT INTO Sincronizzazione VALUES (0, 0);
+-- The build the database is at (AggiornamentiVersione.Applica brings older ones up to the program's).
+CREATE TABLE Versione (Build INTEGER);
+INSERT INTO Versione VALUES (24);
 
 CREATE TABLE TipoRuolo (IDTipoRuolo INTEGER PRIMARY KEY, DescrizioneTipoRuolo VARCHAR(255) COLLATE NOCASE);
 INSERT INTO TipoRuolo VALUES (1, 'Ordinario'), (2, 'Straordinario');
