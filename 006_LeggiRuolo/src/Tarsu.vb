@@ -29,7 +29,7 @@ Public Class Tarsu
     ''' </summary>
     Private Function Leggi(ByVal sql As String, ByVal ParamArray valori() As Object) As DataTable
         Dim tbl As New DataTable
-        Using cn As DbConnection = DBTarsu.OttieniConnesione()
+        Using cn As DbConnection = DBTarsu.GetNewConnection()
             Dim cmd As New OdbcCommand(sql, cn)
             For Each valore In valori
                 cmd.Parameters.AddWithValue("?", valore)
@@ -110,7 +110,7 @@ Public Class Tarsu
     ''' </summary>
     Public Sub EliminaFlusso(ByVal IDImport As String)
         Dim soggetti As String = "SELECT Soggetti_Id FROM Soggetti WHERE Uiu_Id IN (SELECT Uiu_Id FROM Uiu WHERE IDImport=?)"
-        Using cn As DbConnection = DBTarsu.OttieniConnesione()
+        Using cn As DbConnection = DBTarsu.GetNewConnection()
             Dim tr As DbTransaction = cn.BeginTransaction
             For Each sql As String In {"DELETE FROM Pf WHERE Soggetti_Id IN (" & soggetti & ")", "DELETE FROM Pnf WHERE Soggetti_Id IN (" & soggetti & ")",
                                        "DELETE FROM Soggetti WHERE Uiu_Id IN (SELECT Uiu_Id FROM Uiu WHERE IDImport=?)", "DELETE FROM Uiu WHERE IDImport=?", "DELETE FROM Flussi WHERE IDImport=?"}

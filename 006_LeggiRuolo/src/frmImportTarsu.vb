@@ -43,7 +43,7 @@ Public Class frmImportTarsu
     ''' soggetti (P/N). Un errore annulla tutto il file.
     ''' </summary>
     Public Sub ImportaFile(ByVal pathFile As String)
-        Using cn As DbConnection = DBTarsu.OttieniConnesione()
+        Using cn As DbConnection = DBTarsu.GetNewConnection()
             Dim tr As DbTransaction = cn.BeginTransaction
             Dim IDImport As Integer = CInt(DBTarsu.ProssimoID("IDImport", "Flussi", cn, tr))
             Dim idUiu As Integer = CInt(DBTarsu.ProssimoID("Uiu_Id", "Uiu", cn, tr)) - 1
