@@ -299,7 +299,7 @@ Public Class RuoloEsplora
 
         ' The result is the UNION of two SELECTs. Natural persons (NaturaGiuridica = 1) get
         ' "Cognome Nome" and a birthplace. Legal persons (NaturaGiuridica = 2) get
-        ' DenominazioneSocieta and an empty comuneNascita. Both lists must keep the same number
+        ' DenominazioneSocieta and an empty ComuneNascita. Both lists must keep the same number
         ' and order of columns. UNION also drops rows that are identical in every column.
         Dim d_tabella As DataTable = Nothing
         Dim d_sql As String
@@ -313,7 +313,7 @@ Public Class RuoloEsplora
         End If
 
         '-- Persone fisiche --
-        d_sql = "  SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.Cognome & ' ' & Intestatario.Nome AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,comNas.comune AS comuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
+        d_sql = "  SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.Cognome & ' ' & Intestatario.Nome AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,comNas.comune AS ComuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
         d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
         d_sql += " FROM ((Intestatario "
         ' The LEFT JOINs on codice_catastale keep taxpayers whose Belfiore code is missing from
@@ -369,7 +369,7 @@ Public Class RuoloEsplora
 
         '-- Persone giuridiche --
         d_sql += " UNION "
-        d_sql += " SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.DenominazioneSocieta AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,'' AS comuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
+        d_sql += " SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.DenominazioneSocieta AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,'' AS ComuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
         d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
         d_sql += " FROM (Intestatario "
         d_sql += "        LEFT JOIN Comuni ON Intestatario.CodiceBelfiore=Comuni.codice_catastale) "
@@ -491,7 +491,7 @@ Public Class RuoloEsplora
         Dim d_sql As String
 
         '-- L290 --
-        d_sql = "  SELECT fIDImport,IDCointestatario,Cointestatario.CodiceFiscaleDebitore,Cointestatario.Cognome,Cointestatario.Nome,Cointestatario.Sesso,Cointestatario.DataNascita,comNas.comune AS comuneNascita "
+        d_sql = "  SELECT fIDImport,IDCointestatario,Cointestatario.CodiceFiscaleDebitore,Cointestatario.Cognome,Cointestatario.Nome,Cointestatario.Sesso,Cointestatario.DataNascita,comNas.comune AS ComuneNascita "
         d_sql += "        ,Cointestatario.Indirizzo,IIF(Cointestatario.NumeroCivico IS NULL,'',CStr(Cointestatario.NumeroCivico)) & IIf(Cointestatario.LetteraCivico IS NULL OR Cointestatario.LetteraCivico='','','\' & Cointestatario.LetteraCivico) AS Civico, "
         d_sql += "        Cointestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Cointestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Cointestatario.AltroRecapitoNumeroCivico)) & IIf(Cointestatario.LetteraCivico IS NULL OR Cointestatario.AltroRecapitoLetteraCivico='','','\' & Cointestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita"
         d_sql += " FROM ((Cointestatario "
@@ -596,8 +596,6 @@ Public Class RuoloEsplora
             txt.WriteLine(d_tabella.Rows(0).Item("DataNascita").ToString)
             txt.WriteLine("</td>")
             txt.WriteLine("<td>")
-            ' The column was selected as comuneNascita. DataTable column lookup ignores case, so
-            ' "ComuneNascita" finds it.
             txt.WriteLine(d_tabella.Rows(0).Item("ComuneNascita").ToString)
             txt.WriteLine("</td>")
             txt.WriteLine("<td>")
