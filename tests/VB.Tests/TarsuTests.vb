@@ -89,7 +89,7 @@ N;01234567890;ALFA SRL;F205;MILANO"
 
     <Fact>
     Sub FlussoImportatoElencatoEdEliminato()
-        ' A record out of place (or unknown, or with too few fields) leaves nothing of its file.
+        ' A record out of place, unknown, short of fields or with a bad number (or no F first) leaves nothing of its file.
         For Each errato In {"P;RSSMRA80A01H501U;ROSSI;MARIO;1;01/01/1980;H501;ROMA", "X;1", "U;A2;Abitazioni", "U;A2;;novantacinque" & New String(";"c, 16)}
             Assert.ThrowsAny(Of Exception)(Sub() Importa(FLUSSO.Split(vbLf)(0) & vbLf & errato))
         Next
