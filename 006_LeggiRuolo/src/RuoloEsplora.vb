@@ -197,10 +197,10 @@ Public Class RuoloEsplora
         Dim d_campi As String
 
         ' The two cross-check columns are added to the SELECT only when ProductConnectionIsValid
-        ' returns True for ACCERTAMENTO_ANCI. Callers must not expect INCROCIOCF or
+        ' returns True for LeggiTarsu. Callers must not expect INCROCIOCF or
         ' INCROCIOINDIRIZZO otherwise. The filtroIncrocio and filtroCatDatiMetriciTARSU conditions
         ' are still added to the WHERE in either case.
-        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
             d_campi = ",IIF(INCROCIOCODFISC='S','SI','') AS INCROCIOCF,INCROCIOINDIRIZZO"
         Else
             d_campi = ""
@@ -299,21 +299,21 @@ Public Class RuoloEsplora
 
         ' The result is the UNION of two SELECTs. Natural persons (NaturaGiuridica = 1) get
         ' "Cognome Nome" and a birthplace. Legal persons (NaturaGiuridica = 2) get
-        ' DenominazioneSocieta and an empty comuneNascita. Both lists must keep the same number
+        ' DenominazioneSocieta and an empty ComuneNascita. Both lists must keep the same number
         ' and order of columns. UNION also drops rows that are identical in every column.
         Dim d_tabella As DataTable = Nothing
         Dim d_sql As String
 
         Dim d_campi As String
 
-        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+        If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
             d_campi = ",IIF(INCROCIOCODFISC='S','SI','') AS INCROCIOCF,INCROCIOINDIRIZZO"
         Else
             d_campi = ""
         End If
 
         '-- Persone fisiche --
-        d_sql = "  SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.Cognome & ' ' & Intestatario.Nome AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,comNas.comune AS comuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
+        d_sql = "  SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.Cognome & ' ' & Intestatario.Nome AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,comNas.comune AS ComuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
         d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
         d_sql += " FROM ((Intestatario "
         ' The LEFT JOINs on codice_catastale keep taxpayers whose Belfiore code is missing from
@@ -369,7 +369,7 @@ Public Class RuoloEsplora
 
         '-- Persone giuridiche --
         d_sql += " UNION "
-        d_sql += " SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.DenominazioneSocieta AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,'' AS comuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
+        d_sql += " SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.DenominazioneSocieta AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,'' AS ComuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
         d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
         d_sql += " FROM (Intestatario "
         d_sql += "        LEFT JOIN Comuni ON Intestatario.CodiceBelfiore=Comuni.codice_catastale) "
@@ -491,7 +491,7 @@ Public Class RuoloEsplora
         Dim d_sql As String
 
         '-- L290 --
-        d_sql = "  SELECT fIDImport,IDCointestatario,Cointestatario.CodiceFiscaleDebitore,Cointestatario.Cognome,Cointestatario.Nome,Cointestatario.Sesso,Cointestatario.DataNascita,comNas.comune AS comuneNascita "
+        d_sql = "  SELECT fIDImport,IDCointestatario,Cointestatario.CodiceFiscaleDebitore,Cointestatario.Cognome,Cointestatario.Nome,Cointestatario.Sesso,Cointestatario.DataNascita,comNas.comune AS ComuneNascita "
         d_sql += "        ,Cointestatario.Indirizzo,IIF(Cointestatario.NumeroCivico IS NULL,'',CStr(Cointestatario.NumeroCivico)) & IIf(Cointestatario.LetteraCivico IS NULL OR Cointestatario.LetteraCivico='','','\' & Cointestatario.LetteraCivico) AS Civico, "
         d_sql += "        Cointestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Cointestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Cointestatario.AltroRecapitoNumeroCivico)) & IIf(Cointestatario.LetteraCivico IS NULL OR Cointestatario.AltroRecapitoLetteraCivico='','','\' & Cointestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita"
         d_sql += " FROM ((Cointestatario "
@@ -596,8 +596,6 @@ Public Class RuoloEsplora
             txt.WriteLine(d_tabella.Rows(0).Item("DataNascita").ToString)
             txt.WriteLine("</td>")
             txt.WriteLine("<td>")
-            ' The column was selected as comuneNascita. DataTable column lookup ignores case, so
-            ' "ComuneNascita" finds it.
             txt.WriteLine(d_tabella.Rows(0).Item("ComuneNascita").ToString)
             txt.WriteLine("</td>")
             txt.WriteLine("<td>")
@@ -765,9 +763,9 @@ Public Class RuoloEsplora
             '------------------------
             'Metrici TARSU (se presenti)
             '------------------------
-            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
                 ' The TARSU section appears only when ProductConnectionIsValid returns True for
-                ' ACCERTAMENTO_ANCI. It is searched by codFisc alone, across all imports.
+                ' LeggiTarsu. It is searched by codFisc alone, across all imports.
                 objTarsu = New Tarsu
 
                 txt.WriteLine("<br><b>-DATI METRICI TARSU:</b><br>")
@@ -1066,7 +1064,7 @@ Public Class RuoloEsplora
             '------------------------
             'Metrici TARSU (se presenti)
             '------------------------
-            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.ACCERTAMENTO_ANCI) Then
+            If LicenseManager.ProductConnection.ProductConnectionIsValid(LicenseManager.ProductInfo.ProductType.LeggiTarsu) Then
                 objTarsu = New Tarsu
 
                 txt.WriteLine("<br><b>-DATI METRICI TARSU:</b><br>")
