@@ -905,7 +905,7 @@ Public Class RuoloEsplora
         txt.WriteLine("</html>")
         txt.Close()
 
-        Return Path.GetDirectoryName([Assembly].GetEntryAssembly.Location) & "\Temp\riepsogg.html"
+        Return Path.Combine(Path.GetDirectoryName([Assembly].GetEntryAssembly.Location), "Temp", "riepsogg.html")
 
     End Function
     ''' <summary>
@@ -1204,7 +1204,7 @@ Public Class RuoloEsplora
         txt.WriteLine("</html>")
         txt.Close()
 
-        Return Path.GetDirectoryName([Assembly].GetEntryAssembly.Location) & "\Temp\riepsoggpostel.html"
+        Return Path.Combine(Path.GetDirectoryName([Assembly].GetEntryAssembly.Location), "Temp", "riepsoggpostel.html")
 
     End Function
 

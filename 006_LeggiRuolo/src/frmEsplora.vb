@@ -841,7 +841,7 @@ Public Class frmEsplora
                     azione.Comando = "Accertamento"
                     azione.Parametri.Add("7")
                     azione.Parametri.Add(CodFisc)
-                    azione.Parametri.Add(ctxMenuIntestatari.Tag.Cells("Denominazione").Value.ToString)
+                    azione.Parametri.Add(ctxMenuIntestatari.Tag.Cells(If(OttieniTipoRuolo() = "L", "Denominazione", "NOME1")).Value.ToString)
                     azione.Parametri.Add("")
                     azione.Parametri.Add("")
 

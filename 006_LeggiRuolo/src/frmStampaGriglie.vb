@@ -22,8 +22,13 @@ Public Class frmStampaGriglie
     End Sub
 
     Private Sub btnStampa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStampa.Click
-        ' Prints whatever document the browser has loaded.
-        webBrowser.ShowPrintDialog()
+        ' Prints whatever document the browser has loaded. Mono's WebBrowser prints nothing: there
+        ' the page opens in the desktop's browser, which prints it.
+        Try
+            webBrowser.ShowPrintDialog()
+        Catch ex As NotImplementedException
+            Process.Start("xdg-open", """" & NomeFile & """")
+        End Try
     End Sub
 
 End Class

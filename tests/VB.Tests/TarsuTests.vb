@@ -15,7 +15,7 @@ Public Class TarsuTests
     Implements IDisposable
 
     Const CHIAVE As String = "Software\Misanor\VB.Tests"
-    Const FLUSSO As String = "F;01/01/2024;1;1;ROMA;RM;00100
+    Friend Const FLUSSO As String = "F;01/01/2024;1;1;ROMA;RM;00100
 U;A2;Abitazioni di tipo civile;95;88,5;;12;345;;3;60;10;8,5;0;Centro;VIA ROMA 12;1;3;A
 P;RSSMRA80A01H501U;ROSSI;MARIO;1;01/01/1980;H501;ROMA
 P;BNCLCU82B41H501X;BIANCHI;LUCIA;2;01/02/1982;H501;ROMA
@@ -25,7 +25,7 @@ U;C1;Negozi e botteghe;40;40;;12;400;;1;0;0;40;0;Centro;VIA MILANO 3;T;;
 N;01234567890;ALFA SRL;F205;MILANO"
     ' Beside Leggi Ruolo's database, where the product connection finds Leggi Tarsu's.
     ReadOnly cartellaDati As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString(), "Dati")
-    ReadOnly aperte As New List(Of Form)
+    Friend Shared ReadOnly aperte As New List(Of Form)
 
     Sub New()
         License.Init(ProductInfo.ProductType.LeggiRuolo)
@@ -61,7 +61,7 @@ N;01234567890;ALFA SRL;F205;MILANO"
     ''' Runs azione answering with risposta each message box or dialog it opens (Leggi Ruolo's own
     ''' windows are left to close themselves); all go in aperte.
     ''' </summary>
-    Private Sub Rispondendo(risposta As DialogResult, azione As Action)
+    Friend Shared Sub Rispondendo(risposta As DialogResult, azione As Action)
         aperte.Clear()
         Using t As New System.Windows.Forms.Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
@@ -75,7 +75,7 @@ N;01234567890;ALFA SRL;F205;MILANO"
         End Using
     End Sub
 
-    Private Shared Sub Attendi(condizione As Func(Of Boolean))
+    Friend Shared Sub Attendi(condizione As Func(Of Boolean))
         Dim limite = Date.Now.AddSeconds(20)
         Do Until condizione() OrElse Date.Now > limite
             Application.DoEvents()
@@ -83,7 +83,7 @@ N;01234567890;ALFA SRL;F205;MILANO"
         Loop
     End Sub
 
-    Private Shared Function Valori(riga As DataGridViewRow, ParamArray colonne() As String) As String
+    Friend Shared Function Valori(riga As DataGridViewRow, ParamArray colonne() As String) As String
         Return String.Join("|", colonne.Select(Function(c) riga.Cells(c).Value))
     End Function
 
