@@ -8,6 +8,7 @@ Imports Xunit
 ''' The programs' start (License.Init, License.Check) and LicenseManager's jobs, on a registry key
 ''' that the tests own and delete.
 ''' </summary>
+<Collection("Licenza")>
 Public Class LicenseManagerTests
     Implements IDisposable
 
