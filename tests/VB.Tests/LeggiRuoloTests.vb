@@ -82,6 +82,23 @@ Public Class LeggiRuoloTests
     End Sub
 
     <Fact>
+    Sub CambioPasswordChiedeQuellaAttuale()
+        Accedi("admin")
+        Using frm As New frmModificaPassword
+            frm.Show()
+            For Each attuale In {"sbagliata", "admin"}
+                Controllo(frm, "txtPasswordAttuale").Text = attuale
+                Controllo(frm, "txtNuovaPassword").Text = "nuova"
+                Controllo(frm, "txtConferma").Text = "nuova"
+                Rispondendo(DialogResult.OK, Sub() DirectCast(Controllo(frm, "btnConferma"), Button).PerformClick())
+            Next
+            Assert.Equal({"Attenzione", "Cambio password"}, aperte.Select(Function(f) f.Text))
+        End Using
+        Assert.False(Sicurezza.Accedi("admin", "admin"))
+        Assert.True(Sicurezza.Accedi("admin", "nuova"))
+    End Sub
+
+    <Fact>
     Sub LogoutMostraLAccessoEChiudereTermina()
         Accedi("admin")
         Dim logout = DirectCast(Controllo(Principale(), "tlsMenu"), ToolStrip).Items("btnEsci")
