@@ -12,8 +12,7 @@ Public Class frmMain
 #End Region
 #Region "Form Load"
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Updates are applied before licenses and connections are set up. Application.Exit returns
-        ' to the caller, so the rest of Load still runs after a failure.
+        ' Updates are applied before licenses and connections are set up; a failure ends the program.
         EseguiAggiornamentiVersione()
 
         InizializzaLicenzeComuni()
@@ -27,7 +26,8 @@ Public Class frmMain
             AggiornamentiVersione.Applica()
         Catch ex As System.Exception
             MessageBox.Show("La procedura di applicazione degli aggiornamenti non è riuscita, il software verrà chiuso, dettagli:" & ex.Message)
-            Application.Exit()
+            ' Ends at once: under Mono Application.Exit, called while frmMain is being shown, leaves it open.
+            Environment.Exit(1)
         End Try
     End Sub
     Sub InizializzaInformazioniVersioneLicenzaUtente()
@@ -338,12 +338,12 @@ Public Class frmMain
 #End Region
 
     Private Sub btnSuggerimenti_Click(sender As Object, e As EventArgs) Handles btnSuggerimenti.Click
-        Process.Start("http://associazione.example/index.php?option=com_resource&view=article&article=19143&Itemid=353")
+        Process.Start("xdg-open", "http://associazione.example/index.php?option=com_resource&view=article&article=19143&Itemid=353")
     End Sub
 
     Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
         ' Opens the folder one level above the database file's folder, e.g. C:\Dati\DB\ruolo.mdf
         ' gives C:\Dati.
-        Process.Start(System.IO.Directory.GetParent(IO.Path.GetDirectoryName(LicenseManager.ProductConfiguration.Current.NomeDatabase)).FullName)
+        Process.Start("xdg-open", """" & System.IO.Directory.GetParent(IO.Path.GetDirectoryName(LicenseManager.ProductConfiguration.Current.NomeDatabase)).FullName & """")
     End Sub
 End Class
