@@ -1,6 +1,6 @@
 -- Database di Enc (file Enc.sdf): tabelle dei modelli OrmTable (EncModel/Model) e tabelle di configurazione.
 -- Le chiavi sono INT assegnate dal programma (MAX+1); INT per Int32, BIGINT per Int64.
--- Eseguito dal build con sqlite3 (Database/CreateDatabase.targets) e leggibile da OrmDb (dialetto SqlCE).
+-- Eseguito dal build con sqlite3 (SqlDatabase in Enc.csproj, Directory.Build.targets) e leggibile da OrmDb (dialetto SqlCE).
 
 CREATE TABLE Import (
     IDImport INT NOT NULL PRIMARY KEY,
