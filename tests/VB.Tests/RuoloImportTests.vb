@@ -1,0 +1,187 @@
+Imports System.IO
+Imports LeggiRuolo
+Imports LicenseManager
+Imports Microsoft.Win32
+Imports Xunit
+
+''' <summary>
+''' Import flussi Ruolo (frmImport) and Riepilogo flussi (frmRiepilogoFlussi), after the licence check
+''' (Programma.Prepara), on a copy of the database made by the build, with the L290 file Data\Ruolo.txt and the
+''' POSTEL sheet Data\Postel.xls made for the tests.
+''' </summary>
+<Collection("Licenza")>
+Public Class RuoloImportTests
+    Implements IDisposable
+
+    Const CHIAVE As String = "Software\Misanor\VB.Tests"
+    ' A folder of its own also above the database, where the product connection looks for Leggi Tarsu's.
+    ReadOnly cartella As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString(), "Dati")).FullName
+
+    Sub New()
+        License.Init(ProductInfo.ProductType.LeggiRuolo)
+        License.CurrentProductInfo.PathConfig = CHIAVE
+        For Each nome In {"LeggiRuolo.mdb", Path.Combine("Data", "Ruolo.txt"), Path.Combine("Data", "Postel.xls")}
+            File.Copy(Path.Combine(Path.GetDirectoryName(Avvio.Exe), nome), Path.Combine(cartella, Path.GetFileName(nome)))
+        Next
+        ' Closed at once: Mono writes the key now, not on a timer that may outlive it.
+        Using k = Registry.CurrentUser.CreateSubKey(CHIAVE)
+            k.SetValue("NomeDatabase", Path.Combine(cartella, "LeggiRuolo.mdb"))
+        End Using
+        Assert.True(Programma.Prepara())
+        ' Counters of a past synchronisation with Tarsu, which a new or deleted flow must clear.
+        Dichiarazioni.DB.ExecQry("UPDATE Sincronizzazione SET NumeroRecordSoggettiTarsu=3,NumeroRecordFabbricatiTarsu=4")
+    End Sub
+
+    Sub Dispose() Implements IDisposable.Dispose
+        Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
+        Directory.Delete(Path.GetDirectoryName(cartella), True)
+        ProductSettings.Init()
+    End Sub
+
+    Private Shared Function Tabella(sql As String) As String
+        Dim tbl As DataTable = Nothing
+        Dichiarazioni.DB.ExecQry(sql, tbl)
+        Return String.Join(" / ", tbl.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+    End Function
+
+    Private Shared Function Conteggi(ParamArray tabelle() As String) As String
+        Return Tabella("SELECT " & String.Join(",", tabelle.Select(Function(t) "(SELECT COUNT(*) FROM " & t & ")")) & " FROM Sincronizzazione")
+    End Function
+
+    ''' <summary>
+    ''' Shows frm modally, as frmMain does, and does the user's steps one by one whenever no dialog is open and pronto
+    ''' holds. Message boxes are answered with their default button (their titles are returned); in the file dialog
+    ''' the user types what Scegli queued (the folder, then the file names) and presses Open.
+    ''' </summary>
+    Private Function Usa(frm As Form, pronto As Func(Of Boolean), ParamArray passi() As Action) As List(Of String)
+        Dim titoli As New List(Of String)
+        Dim occupato = False, i = 0, tick = 0
+        Using t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   Dim dialogo = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot frm AndAlso f.Modal)
+                                   Dim nome = dialogo?.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                   If nome IsNot Nothing Then
+                                       nome.Text = digitare.Dequeue()
+                                       dialogo.BeginInvoke(Sub() dialogo.Controls.OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick())
+                                   ElseIf dialogo IsNot Nothing Then
+                                       titoli.Add(dialogo.Text)
+                                       DirectCast(dialogo.AcceptButton, Button).PerformClick()
+                                   ElseIf Not occupato AndAlso pronto() OrElse tick > 600 Then
+                                       occupato = True
+                                       Dim passo As Action = If(i < passi.Length AndAlso tick <= 600, passi(i), AddressOf frm.Close)
+                                       i += 1
+                                       frm.BeginInvoke(Sub()
+                                                           passo()
+                                                           occupato = False
+                                                       End Sub)
+                                   End If
+                                   tick += 1
+                               End Sub
+            AddHandler frm.Shown, Sub() t.Start()
+            frm.ShowDialog()
+        End Using
+        Return titoli
+    End Function
+
+    ReadOnly digitare As New Queue(Of String)
+
+    Private Sub Scegli(frm As Form, ParamArray nomi() As String)
+        digitare.Enqueue(cartella)
+        digitare.Enqueue(String.Join(" ", nomi.Select(Function(n) """" & n & """")))
+        Clic(frm, "btnAggiungi")
+    End Sub
+
+    Private Shared Sub Clic(frm As Form, pulsante As String)
+        DirectCast(frm.Controls.Find(pulsante, True)(0), Button).PerformClick()
+    End Sub
+
+    Private Shared Function Elenco(frm As Form) As String()
+        Return DirectCast(frm.Controls.Find("lstFileImport", True)(0), ListView).Items.Cast(Of ListViewItem).Select(Function(l) l.Text & " " & l.SubItems(2).Text).ToArray
+    End Function
+
+    <Fact>
+    Sub ImportFlussiRuoloDaFrmImport()
+        ' A copy of the L290 file with a letter in a holder's Km (it passes the check, its import fails at line 3
+        ' and leaves nothing), and a one-line file that is no L290 flow.
+        Dim righe = File.ReadAllLines(Path.Combine(cartella, "Ruolo.txt"))
+        righe(2) = righe(2).Remove(93, 6).Insert(93, "00001X")
+        File.WriteAllLines(Path.Combine(cartella, "Errato.txt"), righe)
+        File.WriteAllText(Path.Combine(cartella, "Vuoto.txt"), righe(0))
+        Dim frm As New frmImport
+        Dim importati As String() = Nothing
+        Dim titoli = Usa(frm, Function() frm.Controls.Find("btnAggiungi", True)(0).Enabled,
+                         Sub()
+                             frm.Controls.Find("txtCarPrefisso", True)(0).Text = "*"
+                             frm.Controls.Find("txtCarPostFisso", True)(0).Text = "#"
+                         End Sub,
+                         Sub() Scegli(frm, "Ruolo.txt", "Postel.xls", "Errato.txt", "Vuoto.txt"),
+                         Sub() Clic(frm, "btnAvviaImport"),
+                         Sub() importati = Elenco(frm),
+                         Sub() Scegli(frm, "Ruolo.txt"),
+                         Sub() Clic(frm, "btnAvviaImport"))
+
+        Assert.Equal({"Attenzione", "Import avvenuto", "Attenzione"}, titoli)
+        Assert.Equal({"Ruolo.txt Import completato con successo", "Postel.xls Import completato con successo",
+                      "Errato.txt Import non riuscito: Riga 3: Valore numerico non valido: 00001.X",
+                      "Vuoto.txt Impossibile importare il file: tracciato non riconosciuto"}, importati)
+        Assert.Equal({"Ruolo.txt File già importato (import 1), impossibile importare"}, Elenco(frm))
+        ' L290: each record in its table under import 1; N2 takes the person's or the company's fields, N3 all;
+        ' the N4 DataOrdinanza that is no date ("ISO") ends the record there.
+        Dim fData = Function(c As String) "Format(" & c & ",'dd/mm/yyyy')"
+        Assert.Equal("1|1|12345|15/03/2024|" & Date.Today.ToString("dd/MM/yyyy"), Tabella("SELECT IDTestata,fIDImport,CodiceEnteImpositore," & fData("DataInvioFornitura") & "," & fData("DataImport") & " FROM Testata"))
+        Assert.Equal("1|1|1234|1|1|2024|4|0|1|0|N|1|0", Tabella("SELECT * FROM InizioRuolo"))
+        Assert.Equal("1|1|1|00000000000001|RSSMRA80A01H501U|100|VIA ROMA|12|B|0|100|H501|ROMA|1|ROSSI|MARIO|M|01/01/1980|H501||" &
+                     " / 2|1|1|00000000000002|01234567890||VIA MILANO|3|||20100|F205|MILANO|2||||||ALFA SRL|N",
+                     Tabella("SELECT IDIntestatario,fIDImport,ProgressivoMinuta,CodicePartita,CFIntestatarioRuolo,CodiceIndirizzo,Indirizzo,NumeroCivico,LetteraCivico,Km,CAP,CodiceBelfiore,Localita,NaturaGiuridica,Cognome,Nome,Sesso," & fData("DataNascita") & ",CodiceBelfioreComuneNascita,DenominazioneSocieta,IndicatorePartitaCointestata FROM Intestatario ORDER BY IDIntestatario"))
+        Assert.Equal("1|1|00000000000001|BNCLCU82B41H501X|VIA ROMA|12|100|1|BIANCHI|LUCIA|F|01/02/1982|H501|BIANCHI                 LUCIA               F01021982H501",
+                     Tabella("SELECT IDCointestatario,fIDImport,CodicePartita,CodiceFiscaleDebitore,Indirizzo,NumeroCivico,CAP,NaturaGiuridica,Cognome,Nome,Sesso," & fData("DataNascita") & ",CodiceBelfioreComuneNascita,DenominazioneSocieta FROM Cointestatario"))
+        Assert.Equal("1|1|00000000000001|2023|3944|150|123,45|0|01/01/2024|01|TARI 2023 ACCONTO|100000000001AVVISO|1|00000000001|AVVISO|00|000000001AVV|||",
+                     Tabella("SELECT IDDatiContabili,fIDImport,CodicePartita,AnnoRiferimento,CodiceTributo,Imponibile,Imposta,NumeroSemestriCalcoloInteressi," & fData("DataDecorrenzaInteressi") & ",CodiceReparto,InformazioniCartella,InformazioniRuolo,DatiIscrizioneRuolo,NumeroAvviso,DescrizioneTitolo,TipoIscrizione,NumeroOrdinanza,DataOrdinanza,TargaAutomobilistica,DatiMatricola FROM DatiContabili"))
+        Assert.Equal("1|1|1234|1|6|2|1|1|12345", Tabella("SELECT * FROM FineRuolo"))
+        Assert.Equal("1|1|12345|8|1|2|1|1|1", Tabella("SELECT * FROM FineFile"))
+        ' POSTEL: one PosteDati row per filled line (the blank one skipped), CODFISC without the form's "*" and "#",
+        ' Italian amounts; a detail and a rate row for each numbered heading even when blank, the total rate apart.
+        Assert.Equal("1|Postel.xls|" & Date.Today.ToString("dd/MM/yyyy"), Tabella("SELECT IDImport,NomeFile," & fData("DataImport") & " FROM PosteImport"))
+        Assert.Equal("1|1|SIG. ROSSI MARIO|ROSSI MARIO|VIA ROMA, 12|00100|ROMA|RM|RSSMRA80A01H501U|1180,5|1234,56 / 2|1|ALFA SRL|ALFA SRL|VIA MILANO, 3|20100|MILANO|MI|01234567890|300|312",
+                     Tabella("SELECT IDRigaPoste,fIDimport,RigaDestinatario1,NOME1,INDIRIZZO,CAP,DEST,PROV,CODFISC,TOT_NETTO,TOTALE FROM PosteDati ORDER BY IDRigaPoste"))
+        Assert.Equal("1|1|1|2024|VIA ROMA 12|A2|95|2|1180,5 / 2|2|1|2024|VIA MILANO 3|C1|40||300",
+                     Tabella("SELECT IDDettaglio,fIDRigaPoste,NumeroOrdine,Anno,UBIC,CAT,MQ,TARIFFA,IMPORTO FROM PosteDettagli ORDER BY IDDettaglio"))
+        Assert.Equal("1|1|1|617,28|16/04/2024|N / 1|2|2|617,28|16/09/2024|N / 1|0|0|1234,56|16/04/2024|S / 2|1|1|312|16/04/2024|N / 2|2||||N / 2|0|0|312|16/04/2024|S",
+                     Tabella("SELECT fIDRigaPoste,NumeroOrdine,VCAMPO,XRATA," & fData("SCADE") & ",FlagRataTotale FROM PosteRate ORDER BY IDPosteRate"))
+        Assert.Equal("0|0", Tabella("SELECT * FROM Sincronizzazione"))
+        ' The searches' lists: one role per L290 role, one per POSTEL import; the holders' NaturaGiuridica.
+        Assert.Equal({"L1ç1", "P1ç"}, Tipologiche.OttieniRuoli().Rows.Cast(Of DataRow).Select(Function(r) r("CodiceFlussoRuolo")))
+        Dim natura = Tipologiche.OttieniNaturaGiuridica().Rows.Cast(Of DataRow).ToDictionary(Function(r) r("IDNaturaGiuridica").ToString, Function(r) r("DescrizioneNaturaGiuridica"))
+        Assert.Equal({"Persone fisiche", "Persone giuridiche"}, Tabella("SELECT NaturaGiuridica FROM Intestatario ORDER BY IDIntestatario").Split({" / "}, StringSplitOptions.None).Select(Function(n) natura(n)))
+    End Sub
+
+    <Fact>
+    Sub RiepilogoFlussiEdEliminazione()
+        Dim imp As New RuoloImport
+        imp.EseguiImport(Path.Combine(cartella, "Ruolo.txt"))
+        imp.EseguiImportPostel(Path.Combine(cartella, "Postel.xls"), "", "")
+        Dim frm As New frmRiepilogoFlussi
+        Dim grd = DirectCast(frm.Controls.Find("grdRiepilogoFlussiRuolo", True)(0), DataGridView)
+        Dim righe = Function() frm.Controls.Find("lblNumeroFlussiImportatiRuolo", True)(0).Text & ": " & String.Join(" / ", grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+        Dim viste As New List(Of String)
+        Dim elimina = Sub(riga As Integer)
+                          viste.Add(righe())
+                          grd.Rows(riga).Selected = True
+                          Clic(frm, "btnEliminaFlussoRuolo")
+                      End Sub
+        ' The L290 flow first (with all its rows; the synchronisation counters cleared), then the POSTEL one.
+        Dim titoli = Usa(frm, Function() True, Sub() elimina(0),
+                         Sub() viste.Add(Conteggi("Testata", "InizioRuolo", "Intestatario", "Cointestatario", "DatiContabili", "FineRuolo", "FineFile", "PosteImport", "PosteDati") & " " & Tabella("SELECT * FROM Sincronizzazione")),
+                         Sub() elimina(0))
+
+        Dim oggi = Date.Today.ToString("dd/MM/yyyy")
+        Assert.Equal("Tipo,Cod.Flusso,N°Ruoli,Tipo ruolo,DataInvio,Cod.EnteImpos.,N°Rate,Tot.Imposta,Tot.Records,File,DataImport", String.Join(",", grd.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText)))
+        Assert.Equal({"2: File L290|1|1|Ordinario|15/03/2024|12345|4|12345|6||" & oggi & " / File POSTEL|1||||||||Postel.xls|" & oggi & " 00:00:00",
+                      "0|0|0|0|0|0|0|1|2 0|0",
+                      "1: File POSTEL|1||||||||Postel.xls|" & oggi & " 00:00:00"}, viste)
+        Assert.Equal({"Attenzione", "Attenzione"}, titoli)
+        Assert.Equal("0: ", righe())
+        Assert.Equal("0|0|0|0", Conteggi("PosteImport", "PosteDati", "PosteDettagli", "PosteRate"))
+        Assert.Empty(Tipologiche.OttieniRuoli().Rows)
+    End Sub
+End Class
