@@ -161,6 +161,7 @@ Public Class frmConfigurazione
     End Function
 
     Private Sub lnkIstruzioni_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkIstruzioni.LinkClicked
-        Process.Start(Path.Combine(Fn.ExePath(), "Documents\ManualeInstallazioneConfigurazione.pdf"))
+        ' Opened by the desktop (xdg-open), which takes the path with the platform's separator.
+        Process.Start("xdg-open", """" & Path.Combine(Fn.ExePath(), "Documents\ManualeInstallazioneConfigurazione.pdf").Replace("\"c, Path.DirectorySeparatorChar) & """")
     End Sub
 End Class

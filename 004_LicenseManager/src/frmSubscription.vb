@@ -59,7 +59,7 @@ Public Class frmSubscription
     End Sub
 
     Private Sub lnkRinnovaLicenza_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRinnovaLicenza.LinkClicked
-        System.Diagnostics.Process.Start("http://www.softwarehouse.example/rinnovo.php")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.softwarehouse.example/rinnovo.php")
 
     End Sub
 
