@@ -11,6 +11,7 @@ using EncModel.Services;
 using Orm.Data;
 using UIElement.Forms;
 using Xunit;
+using static CSharp.Tests.Ambiente;
 
 namespace CSharp.Tests
 {
@@ -57,37 +58,7 @@ namespace CSharp.Tests
 
         static string Righe(DataTable t) { return string.Join(" | ", t.Rows.Cast<DataRow>().Select(r => string.Join(",", r.ItemArray))); }
 
-        static string Tabella(string sql)
-        {
-            DataTable t = null;
-            Declarations.DB.ExecQry(sql, ref t);
-            return Righe(t);
-        }
-
-        // Shows the form modally, as frmMain does, and does the user's steps one by one whenever the form is ready;
-        // every dialog it opens (file dialog, message boxes) is answered with its default button and its title kept.
-        static List<string> Usa(Form frm, Func<bool> pronto, params Action[] passi)
-        {
-            var titoli = new List<string>();
-            bool occupato = false;
-            int i = 0, tick = 0;
-            var t = new Timer { Interval = 100 };
-            t.Tick += (s, e) =>
-            {
-                Form dialogo = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f != frm && f.Modal);
-                if (dialogo != null) { titoli.Add(dialogo.Text); ((Button)dialogo.AcceptButton).PerformClick(); }
-                else if (!occupato && pronto() || ++tick > 600)
-                {
-                    occupato = true;
-                    Action passo = i < passi.Length && tick <= 600 ? passi[i++] : frm.Close;
-                    frm.BeginInvoke((Action)(() => { passo(); occupato = false; }));
-                }
-            };
-            frm.Shown += (s, e) => t.Start();
-            frm.ShowDialog();
-            t.Dispose();
-            return titoli;
-        }
+        static string Tabella(string sql) { return Righe(Declarations.DB.Qry(sql)); }
 
         [Fact]
         public void ImportFlussiDaFrmImport()
@@ -128,10 +99,10 @@ namespace CSharp.Tests
             imp.ExecuteImport(fileEnc);
             imp.ExecuteImport(fileEnc);
             var frm = new frmImportResume(new EncImport());
-            var grd = (DataGridView)frm.Controls.Find("grdResume", true)[0];
-            Func<string> righe = () => frm.Controls.Find("lblNumeroFlussiImportati", true)[0].Text + ": " + string.Join(" | ", grd.Rows.Cast<DataGridViewRow>().Select(r => string.Join(",", r.Cells.Cast<DataGridViewCell>().Select(c => c.Value))));
+            var grd = C<DataGridView>(frm, "grdResume");
+            Func<string> righe = () => C<Control>(frm, "lblNumeroFlussiImportati").Text + ": " + string.Join(" | ", grd.Rows.Cast<DataGridViewRow>().Select(r => string.Join(",", r.Cells.Cast<DataGridViewCell>().Select(c => c.Value))));
             string prima = null;
-            var titoli = Usa(frm, () => true, () => { prima = righe(); grd.Rows[0].Selected = true; ((Button)frm.Controls.Find("btnDelete", true)[0]).PerformClick(); });
+            var titoli = Usa(frm, () => true, () => { prima = righe(); grd.Rows[0].Selected = true; C<Button>(frm, "btnDelete").PerformClick(); });
 
             Assert.Equal("Codice,File importato,N°Rec.Testa,N°Rec.Coda,N°Rec.Frontespizio,N°Rec.QuadroA,N°Rec.QuadroB,N°Rec.TestaCD",
                 string.Join(",", grd.Columns.Cast<DataGridViewColumn>().Select(c => c.HeaderText)));

@@ -12,6 +12,7 @@ using EncModel.Services;
 using LicenseManager;
 using Microsoft.Win32;
 using Xunit;
+using static CSharp.Tests.Ambiente;
 
 namespace CSharp.Tests
 {
@@ -22,14 +23,14 @@ namespace CSharp.Tests
     {
         const string CHIAVE = @"Software\Misanor\CSharp.Tests";
         const string CF = "80012345678";
-        static readonly string cartella = Path.GetDirectoryName(Avvio.Exe);
         readonly List<string> database = new List<string>();
 
         public EncTests()
         {
+            string db = Database();
             License.Init(ProductInfo.ProductType.EntiNonCommerciali);
             License.CurrentProductInfo.PathConfig = CHIAVE;
-            ProductConfiguration.Current.SaveConfiguration(ProductConfiguration.CONF_NAME_NOME_DATABASE, NuovoDatabase());
+            ProductConfiguration.Current.SaveConfiguration(ProductConfiguration.CONF_NAME_NOME_DATABASE, db);
             ProductConfiguration.Init();
             Declarations.InizializzaConnessioneDatabase();
         }
@@ -41,36 +42,10 @@ namespace CSharp.Tests
             database.ForEach(File.Delete);
         }
 
-        // A database as the build makes it from Enc.sql.
-        string NuovoDatabase()
+        string Database()
         {
-            string db = Path.GetTempFileName();
-            database.Add(db);
-            new Orm.Data.OrmDb { SelctedSQLDialect = Orm.Data.OrmDb.SqlDialect.SqlCE, DatabaseName = db }.ExecQry(File.ReadAllText(Path.Combine(cartella, "Enc.sql")));
-            return db;
-        }
-
-        static T C<T>(Form frm, string nome) where T : Control => (T)frm.Controls.Find(nome, true)[0];
-
-        // Runs azione, closing each modal window (form or message box) it opens, after guarda has looked at it.
-        static List<Form> ChiudendoModali(Action azione, Action<Form> guarda = null)
-        {
-            var aperte = new List<Form>();
-            using (var t = new System.Windows.Forms.Timer { Interval = 50 })
-            {
-                t.Tick += (s, e) =>
-                {
-                    foreach (Form f in Application.OpenForms.Cast<Form>().Where(x => x.Modal && !aperte.Contains(x)).ToList())
-                    {
-                        aperte.Add(f);
-                        guarda?.Invoke(f);
-                        f.DialogResult = DialogResult.Cancel;
-                    }
-                };
-                t.Start();
-                azione();
-            }
-            return aperte;
+            database.Add(NuovoDatabase().DatabaseName);
+            return database.Last();
         }
 
         [Fact]
@@ -138,7 +113,7 @@ namespace CSharp.Tests
         [Fact]
         public void LicenzaComunaleCambiaDatabaseEApplicaGliAggiornamenti()
         {
-            string dbComune = NuovoDatabase();
+            string dbComune = Database();
             using (RegistryKey key = Registry.CurrentUser.CreateSubKey(CHIAVE))
             {
                 key.SetValue("LicenzaComuni", "1");

@@ -1,7 +1,5 @@
 Imports System.IO
 Imports LeggiRuolo
-Imports LicenseManager
-Imports Microsoft.Win32
 Imports Xunit
 Imports VB.Tests.TarsuTests
 
@@ -13,39 +11,13 @@ Imports VB.Tests.TarsuTests
 ''' </summary>
 <Collection("Licenza")>
 Public Class EsploraTests
-    Implements IDisposable
-
-    Const CHIAVE As String = "Software\Misanor\VB.Tests"
-    ReadOnly cartellaDati As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString(), "Dati")
+    Inherits AmbienteLeggiRuolo
 
     Sub New()
-        License.Init(ProductInfo.ProductType.LeggiRuolo)
-        License.CurrentProductInfo.PathConfig = CHIAVE
-        Directory.CreateDirectory(cartellaDati)
-        For Each nome In {"LeggiRuolo.mdb", "LeggiTarsu.mdb"}
-            File.Copy(Path.Combine(Path.GetDirectoryName(Avvio.Exe), nome), Path.Combine(cartellaDati, nome))
-        Next
-        Registry.CurrentUser.CreateSubKey(CHIAVE).SetValue("NomeDatabase", Path.Combine(cartellaDati, "LeggiRuolo.mdb"))
-        Assert.True(Programma.Prepara())
-        Call New RuoloImport().EseguiImport(Path.Combine(Path.GetDirectoryName(Avvio.Exe), "Data", "Ruolo.txt"))
-        File.WriteAllText(Path.Combine(cartellaDati, "tarsu.txt"), FLUSSO)
-        Using frm As New frmImportTarsu
-            frm.ImportaFile(Path.Combine(cartellaDati, "tarsu.txt"))
-        End Using
+        MyBase.New("LeggiRuolo.mdb", "LeggiTarsu.mdb")
+        Call New RuoloImport().EseguiImport(Path.Combine(cartella, "Data", "Ruolo.txt"))
+        ImportaTarsu(FLUSSO)
     End Sub
-
-    Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).ToList
-            f.Close()
-        Next
-        Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
-        Directory.Delete(Path.GetDirectoryName(cartellaDati), True)
-        ProductSettings.Init()
-    End Sub
-
-    Private Shared Function Trova(frm As Form, nome As String) As Control
-        Return frm.Controls.Find(nome, True)(0)
-    End Function
 
     ''' <summary>
     ''' Opens Esplora and, once the synchronisation check is over, searches (CERCA) with one filter.
@@ -56,12 +28,12 @@ Public Class EsploraTests
             frm.Show()
             Attendi(Function() Not Trova(frm, "lblSincronizzazioneControlloInCorso").Visible)
         End If
-        DirectCast(Trova(frm, "btnSvuotaFiltri"), Button).PerformClick()
+        Clic(frm, "btnSvuotaFiltri")
         Trova(frm, filtro).Text = valore
         Dim trovati = Trova(frm, "lblNumeroIntestatari")
         trovati.Text = ""
         Rispondendo(DialogResult.OK, Sub()
-                                         DirectCast(Trova(frm, "btnRicercaIntestatari"), Button).PerformClick()
+                                         Clic(frm, "btnRicercaIntestatari")
                                          Attendi(Function() trovati.Text <> "")
                                      End Sub)
         Return frm
@@ -72,11 +44,11 @@ Public Class EsploraTests
         Dim frm As frmEsplora = Nothing
         For Each filtro In {"txtFiltroIntestatarioCodiceFiscale|RSSMRA80A01H501U", "txtFiltroIntestatarioDenominazione|ROSSI MARIO"}
             frm = Cerca(filtro.Split("|"c)(0), filtro.Split("|"c)(1), frm)
-            Dim titolari = DirectCast(Trova(frm, "grdIntestatari"), DataGridView)
+            Dim titolari = Trova(Of DataGridView)(frm, "grdIntestatari")
             Assert.Equal("RSSMRA80A01H501U|ROSSI MARIO|01/01/1980|ROMA|VIA ROMA|12\B|ROMA (RM)", Valori(titolari.Rows.Cast(Of DataGridViewRow).Single, "CFIntestatarioRuolo", "Denominazione", "DataNascita", "ComuneNascita", "Indirizzo", "Civico", "RecapitoComune"))
             titolari.Rows(0).Selected = True
-            Assert.Equal("2023|3944|150|123,45|TARI 2023 ACCONTO", Valori(DirectCast(Trova(frm, "grdDatiContabili"), DataGridView).Rows.Cast(Of DataGridViewRow).Single, "AnnoRiferimento", "CodiceTributo", "Imponibile", "Imposta", "InformazioniCartella"))
-            Assert.Equal("BNCLCU82B41H501X|BIANCHI|LUCIA", Valori(DirectCast(Trova(frm, "grdCointestatari"), DataGridView).Rows.Cast(Of DataGridViewRow).Single, "CodiceFiscaleDebitore", "Cognome", "Nome"))
+            Assert.Equal("2023|3944|150|123,45|TARI 2023 ACCONTO", Valori(Trova(Of DataGridView)(frm, "grdDatiContabili").Rows.Cast(Of DataGridViewRow).Single, "AnnoRiferimento", "CodiceTributo", "Imponibile", "Imposta", "InformazioniCartella"))
+            Assert.Equal("BNCLCU82B41H501X|BIANCHI|LUCIA", Valori(Trova(Of DataGridView)(frm, "grdCointestatari").Rows.Cast(Of DataGridViewRow).Single, "CodiceFiscaleDebitore", "Cognome", "Nome"))
         Next
 
         ' The summary page is written and shown; with no engine in Mono's WebBrowser, STAMPA hands the
@@ -92,16 +64,16 @@ Public Class EsploraTests
             AddHandler t.Tick, Sub()
                                    For Each f In Application.OpenForms.OfType(Of frmStampaGriglie).ToList
                                        pagina = f.NomeFile
-                                       DirectCast(Trova(f, "btnStampa"), Button).PerformClick()
+                                       Clic(f, "btnStampa")
                                        f.Close()
                                    Next
                                End Sub
             t.Start()
-            DirectCast(Trova(frm, "btnRiepilogoSoggetto"), Button).PerformClick()
+            Clic(frm, "btnRiepilogoSoggetto")
         End Using
         Attendi(Function() File.Exists(stampata))
         Environment.SetEnvironmentVariable("PATH", percorso)
-        Assert.Equal(Path.Combine(Path.GetDirectoryName(Avvio.Exe), "Temp", "riepsogg.html"), pagina)
+        Assert.Equal(Path.Combine(cartella, "Temp", "riepsogg.html"), pagina)
         Dim testo = File.ReadAllText(pagina)
         For Each valore In {"ROSSI MARIO", "TARI 2023 ACCONTO", "BIANCHI LUCIA", "Abitazioni di tipo civile", "Autorimesse"}
             Assert.Contains(valore, testo)
@@ -113,7 +85,7 @@ Public Class EsploraTests
     <Fact>
     Sub ComandiAGedatDalMenuDelTitolare()
         Dim frm = Cerca("txtFiltroIntestatarioCodiceFiscale", "RSSMRA80A01H501U")
-        Dim titolari = DirectCast(Trova(frm, "grdIntestatari"), DataGridView)
+        Dim titolari = Trova(Of DataGridView)(frm, "grdIntestatari")
         titolari.Rows(0).Selected = True
         Dim menu = titolari.ContextMenuStrip
         ' The right click on a row puts it in the menu's Tag (Opening); then the item is chosen.
@@ -128,10 +100,10 @@ Public Class EsploraTests
         Dim gedat = Path.Combine(cartellaDati, "Gedat", "Gedat.exe")
         Directory.CreateDirectory(Path.GetDirectoryName(gedat))
         File.Copy(Avvio.Exe, gedat)
-        Registry.CurrentUser.CreateSubKey(CHIAVE).SetValue("LinkGedat", gedat)
+        ScriviChiave("LinkGedat", gedat)
         scegli("btnGEDATRicercaIncrociata")
         Assert.Empty(aperte)
-        DirectCast(Trova(frm, "grdDatiMetriciTarsu"), DataGridView).Rows(1).Selected = True
+        Trova(Of DataGridView)(frm, "grdDatiMetriciTarsu").Rows(1).Selected = True
         scegli("btnGEDATCruscottoAccertamenti")
         Assert.Empty(aperte)
         Assert.Equal({"Accertamento,7,RSSMRA80A01H501U,ROSSI MARIO,,,,12,346,,7,VIA ROMA 12,,C6,", "RicercaIncrociata_CF,RSSMRA80A01H501U"}, File.ReadAllLines(Path.Combine(Path.GetDirectoryName(gedat), "Comandi.dat")))
@@ -142,10 +114,10 @@ Public Class EsploraTests
     Sub ReportTuttoInCsvEPdf()
         Using frm As New frmReportConfronto
             frm.Show()
-            DirectCast(Trova(frm, "cmbFiltroDati"), ComboBox).SelectedIndex = frmReportConfronto.TipoExport.Tutto
+            Trova(Of ComboBox)(frm, "cmbFiltroDati").SelectedIndex = frmReportConfronto.TipoExport.Tutto
             For Each formato In {"CSV", "PDF"}
                 Trova(frm, "txtNomeFile" & formato).Text = Path.Combine(cartellaDati, "report." & formato)
-                Dim esporta = DirectCast(Trova(frm, "btnFile" & formato), Button)
+                Dim esporta = Trova(Of Button)(frm, "btnFile" & formato)
                 Rispondendo(DialogResult.OK, Sub()
                                                  esporta.PerformClick()
                                                  Attendi(Function() esporta.Visible)

@@ -1,8 +1,6 @@
 Imports System.IO
-Imports System.Threading
 Imports LeggiRuolo
 Imports LicenseManager
-Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
@@ -11,62 +9,22 @@ Imports Xunit
 ''' </summary>
 <Collection("Licenza")>
 Public Class LeggiRuoloTests
-    Implements IDisposable
-
-    Const CHIAVE As String = "Software\Misanor\VB.Tests"
-    Shared ReadOnly cartella As String = Path.GetDirectoryName(Avvio.Exe)
-    ' A folder of its own: the search for Leggi Tarsu's database looks in it and in the one above.
-    ReadOnly cartellaDati As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString(), "Dati")
-    ReadOnly aperte As New List(Of Form)
+    Inherits AmbienteLeggiRuolo
 
     Sub New()
-        License.Init(ProductInfo.ProductType.LeggiRuolo)
-        License.CurrentProductInfo.PathConfig = CHIAVE
-        Directory.CreateDirectory(cartellaDati)
-        File.Copy(Path.Combine(cartella, "LeggiRuolo.mdb"), Path.Combine(cartellaDati, "LeggiRuolo.mdb"))
-        Registry.CurrentUser.CreateSubKey(CHIAVE).SetValue("NomeDatabase", Path.Combine(cartellaDati, "LeggiRuolo.mdb"))
-        Assert.True(Programma.Prepara())
+        MyBase.New("LeggiRuolo.mdb")
         RisorseGlobali.frmLogIn = New frmLogIn
         RisorseGlobali.frmLogIn.Show()
     End Sub
-
-    Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).ToList
-            f.Close()
-        Next
-        Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
-        Directory.Delete(Path.GetDirectoryName(cartellaDati), True)
-        ProductSettings.Init()
-    End Sub
-
-    ''' <summary>
-    ''' Runs azione answering each modal window it opens with risposta; the windows go in aperte.
-    ''' </summary>
-    Private Sub Rispondendo(risposta As DialogResult, azione As Action)
-        Using t As New System.Windows.Forms.Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not aperte.Contains(x)).ToList
-                                       aperte.Add(f)
-                                       f.DialogResult = risposta
-                                   Next
-                               End Sub
-            t.Start()
-            azione()
-        End Using
-    End Sub
-
-    Private Function Controllo(frm As Form, nome As String) As Control
-        Return frm.Controls.Find(nome, True)(0)
-    End Function
 
     Private Function Principale() As Form
         Return Application.OpenForms.Cast(Of Form).SingleOrDefault(Function(f) TypeOf f Is frmMain)
     End Function
 
     Private Sub Accedi(password As String)
-        Controllo(RisorseGlobali.frmLogIn, "txtUsername").Text = "admin"
-        Controllo(RisorseGlobali.frmLogIn, "txtPassword").Text = password
-        Rispondendo(DialogResult.OK, Sub() DirectCast(Controllo(RisorseGlobali.frmLogIn, "btnAccedi"), Button).PerformClick())
+        Trova(RisorseGlobali.frmLogIn, "txtUsername").Text = "admin"
+        Trova(RisorseGlobali.frmLogIn, "txtPassword").Text = password
+        Rispondendo(DialogResult.OK, Sub() Clic(RisorseGlobali.frmLogIn, "btnAccedi"))
     End Sub
 
     <Fact>
@@ -86,13 +44,14 @@ Public Class LeggiRuoloTests
         Accedi("admin")
         Using frm As New frmModificaPassword
             frm.Show()
+            Dim titoli As New List(Of String)
             For Each attuale In {"sbagliata", "admin"}
-                Controllo(frm, "txtPasswordAttuale").Text = attuale
-                Controllo(frm, "txtNuovaPassword").Text = "nuova"
-                Controllo(frm, "txtConferma").Text = "nuova"
-                Rispondendo(DialogResult.OK, Sub() DirectCast(Controllo(frm, "btnConferma"), Button).PerformClick())
+                Trova(frm, "txtPasswordAttuale").Text = attuale
+                Trova(frm, "txtNuovaPassword").Text = "nuova"
+                Trova(frm, "txtConferma").Text = "nuova"
+                titoli.AddRange(Rispondendo(DialogResult.OK, Sub() Clic(frm, "btnConferma")).Select(Function(f) f.Text))
             Next
-            Assert.Equal({"Attenzione", "Cambio password"}, aperte.Select(Function(f) f.Text))
+            Assert.Equal({"Attenzione", "Cambio password"}, titoli)
         End Using
         Assert.False(Sicurezza.Accedi("admin", "admin"))
         Assert.True(Sicurezza.Accedi("admin", "nuova"))
@@ -101,7 +60,7 @@ Public Class LeggiRuoloTests
     <Fact>
     Sub LogoutMostraLAccessoEChiudereTermina()
         Accedi("admin")
-        Dim logout = DirectCast(Controllo(Principale(), "tlsMenu"), ToolStrip).Items("btnEsci")
+        Dim logout = Trova(Of ToolStrip)(Principale(), "tlsMenu").Items("btnEsci")
         Rispondendo(DialogResult.No, Sub() logout.PerformClick())
         Assert.NotNull(Principale())
         Rispondendo(DialogResult.Yes, Sub() logout.PerformClick())
@@ -119,15 +78,9 @@ Public Class LeggiRuoloTests
         Dim comandi = Path.Combine(cartella, ProductLink.FILE_COMANDI)
         Try
             File.WriteAllText(comandi, ProductLink.RUOLO_CMD_ESPLORA_DATI_CF & ",RSSMRA80A01H501U" & vbCrLf)
-            Rispondendo(DialogResult.Cancel, Sub()
-                                                 Dim limite = Date.Now.AddSeconds(20)
-                                                 Do Until aperte.Count > 0 OrElse Date.Now > limite
-                                                     Application.DoEvents()
-                                                     Thread.Sleep(20)
-                                                 Loop
-                                             End Sub)
+            Rispondendo(DialogResult.Cancel, Sub() Attendi(Function() aperte.Count > 0), ancheLeggiRuolo:=True)
             Dim esplora = DirectCast(aperte.Single, frmEsplora)
-            Assert.Equal("RSSMRA80A01H501U", Controllo(esplora, "txtFiltroIntestatarioCodiceFiscale").Text)
+            Assert.Equal("RSSMRA80A01H501U", Trova(esplora, "txtFiltroIntestatarioCodiceFiscale").Text)
             Assert.Same(Principale(), esplora.Owner)
             Assert.StartsWith("*", File.ReadAllText(comandi))
         Finally
@@ -137,13 +90,11 @@ Public Class LeggiRuoloTests
 
     <Fact>
     Sub AggiornamentiPortanoIlDatabaseAllaBuildDelProgramma()
-        Dim tbl As DataTable = Nothing
         Dichiarazioni.DB.ExecQry("UPDATE Versione SET Build=22")
         Dichiarazioni.DB.ExecQry("DELETE FROM Sincronizzazione")
         For i = 1 To 2
             AggiornamentiVersione.Applica()
-            Dichiarazioni.DB.ExecQry("SELECT Build,(SELECT COUNT(*) FROM Sincronizzazione) AS Righe FROM Versione", tbl)
-            Assert.Equal("24|1", String.Join("|", tbl.Rows(0).ItemArray))
+            Assert.Equal("24|1", Tabella("SELECT Build,(SELECT COUNT(*) FROM Sincronizzazione) AS Righe FROM Versione"))
         Next
         Dichiarazioni.DB.ExecQry("UPDATE Versione SET Build=25")
         Assert.Throws(Of Exception)(Sub() AggiornamentiVersione.Applica())

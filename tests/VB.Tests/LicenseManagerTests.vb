@@ -10,50 +10,22 @@ Imports Xunit
 ''' </summary>
 <Collection("Licenza")>
 Public Class LicenseManagerTests
-    Implements IDisposable
+    Inherits AmbienteLicenza
 
-    Const CHIAVE As String = "Software\Misanor\VB.Tests"
     Const MAIL As String = "uffici@comune.example"
-    Shared ReadOnly cartella As String = AppDomain.CurrentDomain.BaseDirectory
-    Shared ReadOnly exeAvvio As String = Avvio.Exe
 
     Sub New()
-        License.Init(ProductInfo.ProductType.LeggiRuolo)
-        License.CurrentProductInfo.PathConfig = CHIAVE
         ProductConfiguration.Init()
-    End Sub
-
-    Sub Dispose() Implements IDisposable.Dispose
-        Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
-        ProductSettings.Init()
     End Sub
 
     Private Shared Function Seriale(prodotti As String, mail As String, scadenza As Date?) As String
         Return New SerialInfo With {.ProductIDString = prodotti, .Comune = "Comune di prova", .Mail = mail, .ExpireDate = scadenza}.Cripta()
     End Function
 
-    ''' <summary>
-    ''' Runs azione, closing each modal window (form or message box) it opens; returns them.
-    ''' </summary>
-    Private Shared Function ChiudendoModali(azione As Action) As List(Of Form)
-        Dim aperte As New List(Of Form)
-        Using t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not aperte.Contains(x)).ToList
-                                       aperte.Add(f)
-                                       f.DialogResult = DialogResult.Cancel
-                                   Next
-                               End Sub
-            t.Start()
-            azione()
-        End Using
-        Return aperte
-    End Function
-
     <Fact>
     Sub SenzaSerialeLAvvioChiedeLAttivazione()
         Dim esito = True
-        Dim aperte = ChiudendoModali(Sub() esito = License.Check(Nothing))
+        Dim aperte = Rispondendo(DialogResult.Cancel, Sub() esito = License.Check(Nothing))
         Assert.False(esito)
         Assert.IsType(Of frmMailSeriale)(aperte.Single)
     End Sub
@@ -64,12 +36,12 @@ Public Class LicenseManagerTests
         For Each s In {Seriale("5", MAIL, Nothing), Seriale("7", "altro@comune.example", Date.Today.AddDays(-1))}
             Using frm As New frmMailSeriale
                 frm.Show()
-                frm.Controls.Find("txtMail", True)(0).Text = MAIL
-                frm.Controls.Find("txtSeriale", True)(0).Text = s
-                Dim aperte = ChiudendoModali(Sub() DirectCast(frm.Controls.Find("btnConferma", True)(0), Button).PerformClick())
+                Trova(frm, "txtMail").Text = MAIL
+                Trova(frm, "txtSeriale").Text = s
+                Dim aperte = Rispondendo(DialogResult.Cancel, Sub() Clic(frm, "btnConferma"))
                 Assert.Single(aperte)
                 Assert.NotEqual(DialogResult.OK, frm.DialogResult)
-                Assert.Null(Registry.CurrentUser.OpenSubKey(CHIAVE).GetValue(ProductConfiguration.CONF_NAME_SERIALE))
+                Assert.Null(LeggiChiave(ProductConfiguration.CONF_NAME_SERIALE))
             End Using
         Next
     End Sub
@@ -79,7 +51,7 @@ Public Class LicenseManagerTests
         ProductConfiguration.Current.SaveConfiguration(ProductConfiguration.CONF_NAME_SERIALE, Seriale("7", MAIL, Date.Today.AddDays(-1)))
         Dim backup As Action = Sub() Return
         Dim esito = True
-        Dim aperte = ChiudendoModali(Sub() esito = License.Check(backup))
+        Dim aperte = Rispondendo(DialogResult.Cancel, Sub() esito = License.Check(backup))
         Assert.False(esito)
         Assert.Same(backup, DirectCast(aperte.Single, frmSubscription).BackupAction)
         Assert.Equal("Comune di prova", License.CurrentSerialInfo.Comune)
@@ -87,36 +59,37 @@ Public Class LicenseManagerTests
 
     <Fact>
     Sub LicenzeComunaliEValoriCifrati()
-        Dim key = Registry.CurrentUser.CreateSubKey(CHIAVE)
-        key.SetValue("LicenzaComuni", "10")
-        key.SetValue("NomeComune1", "ROMA") : key.SetValue("NomeDatabase1", "roma.mdb")
-        key.SetValue("NomeComune2", "MILANO") : key.SetValue("NomeDatabase2", "milano.mdb")
-        key.SetValue("GEDATEnterprise", "1")
-        key.SetValue("SQLServerHost", "localhost") : key.SetValue("SQLServerDatabase", "GEDAT")
-        key.SetValue("SQLServerUsername", "utente")
-        key.SetValue("SQLServerPassword", "@!" & SharedUtils.Utils.Crypt.Protect("segreta"))
-        ProductConfiguration.Init()
-        Dim conf = ProductConfiguration.Current
-        Assert.Equal({"ROMA", "MILANO"}, conf.ElencoLicenzeComune.Select(Function(l) l.NomeComune))
-        conf.UtilizzaLicenza("MILANO")
-        Assert.Equal("milano.mdb", conf.NomeDatabase)
-        conf.UtilizzaLicenza("TORINO")
-        Assert.Equal("roma.mdb", conf.NomeDatabase)
-        Assert.Equal("segreta", conf.SQLServerPassword)
-        Assert.Equal("utente", conf.SQLServerUsername)
-        ' The plain username was stored again encrypted, and reads back.
-        Assert.StartsWith("@!", Registry.CurrentUser.OpenSubKey(CHIAVE).GetValue("SQLServerUsername"))
-        ProductConfiguration.Init()
-        Assert.Equal("utente", ProductConfiguration.Current.SQLServerUsername)
-        Assert.Equal(License.BundleType.GedatEnterprise, License.GetLicenseType)
-        key.SetValue("GEDATEnterprise", "0") : key.SetValue("AccertaTU", "1")
-        ProductConfiguration.Init()
-        Assert.Equal(License.BundleType.AnyAdministrator, License.GetLicenseType)
+        Using key = Registry.CurrentUser.CreateSubKey(CHIAVE)
+            key.SetValue("LicenzaComuni", "10")
+            key.SetValue("NomeComune1", "ROMA") : key.SetValue("NomeDatabase1", "roma.mdb")
+            key.SetValue("NomeComune2", "MILANO") : key.SetValue("NomeDatabase2", "milano.mdb")
+            key.SetValue("GEDATEnterprise", "1")
+            key.SetValue("SQLServerHost", "localhost") : key.SetValue("SQLServerDatabase", "GEDAT")
+            key.SetValue("SQLServerUsername", "utente")
+            key.SetValue("SQLServerPassword", "@!" & SharedUtils.Utils.Crypt.Protect("segreta"))
+            ProductConfiguration.Init()
+            Dim conf = ProductConfiguration.Current
+            Assert.Equal({"ROMA", "MILANO"}, conf.ElencoLicenzeComune.Select(Function(l) l.NomeComune))
+            conf.UtilizzaLicenza("MILANO")
+            Assert.Equal("milano.mdb", conf.NomeDatabase)
+            conf.UtilizzaLicenza("TORINO")
+            Assert.Equal("roma.mdb", conf.NomeDatabase)
+            Assert.Equal("segreta", conf.SQLServerPassword)
+            Assert.Equal("utente", conf.SQLServerUsername)
+            ' The plain username was stored again encrypted, and reads back.
+            Assert.StartsWith("@!", LeggiChiave("SQLServerUsername"))
+            ProductConfiguration.Init()
+            Assert.Equal("utente", ProductConfiguration.Current.SQLServerUsername)
+            Assert.Equal(License.BundleType.GedatEnterprise, License.GetLicenseType)
+            key.SetValue("GEDATEnterprise", "0") : key.SetValue("AccertaTU", "1")
+            ProductConfiguration.Init()
+            Assert.Equal(License.BundleType.AnyAdministrator, License.GetLicenseType)
+        End Using
     End Sub
 
     <Fact>
     Sub ComandoAdAltroProdottoPassaPerComandiDat()
-        ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, exeAvvio)
+        ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, Avvio.Exe)
         Try
             ProductLink.SendAction(ProductInfo.ProductType.Gedat, New ProductLink.Azione With {.Comando = ProductLink.GEPRA_CMD_RICERCA_INCROCIATA_CF, .Parametri = New List(Of String) From {"RSSMRA80A01H501U", "ROSSI"}}, "utente", "pwd")
             Dim letta As ProductLink.Azione = Nothing
@@ -136,13 +109,13 @@ Public Class LicenseManagerTests
         ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, "/opt/Gedat/Gedat.exe")
         Using frm As New frmConfigureLink
             frm.Show()
-            Dim riga = frm.Controls.Find("repConnection", True)(0).Controls.OfType(Of DataRepeaterItem).Single
+            Dim riga = Trova(frm, "repConnection").Controls.OfType(Of DataRepeaterItem).Single
             Assert.Equal("GE.DA.T", riga.Controls("lblProductName").Text)
             Assert.Equal("/opt/Gedat/Gedat.exe", riga.Controls("txtDatabaseExe").Text)
             Assert.NotNull(DirectCast(riga.Controls("pbxProductIcon"), PictureBox).BackgroundImage)
             DirectCast(riga.Controls("btnClean"), Button).PerformClick()
             Assert.Equal("", riga.Controls("txtDatabaseExe").Text)
-            Assert.Equal("", Registry.CurrentUser.OpenSubKey(CHIAVE).GetValue("LinkGedat"))
+            Assert.Equal("", LeggiChiave("LinkGedat"))
         End Using
     End Sub
 End Class

@@ -1,7 +1,5 @@
 Imports System.IO
 Imports LeggiRuolo
-Imports LicenseManager
-Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
@@ -11,108 +9,42 @@ Imports Xunit
 ''' </summary>
 <Collection("Licenza")>
 Public Class RuoloImportTests
-    Implements IDisposable
-
-    Const CHIAVE As String = "Software\Misanor\VB.Tests"
-    ' A folder of its own also above the database, where the product connection looks for Leggi Tarsu's.
-    ReadOnly cartella As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString(), "Dati")).FullName
+    Inherits AmbienteLeggiRuolo
 
     Sub New()
-        License.Init(ProductInfo.ProductType.LeggiRuolo)
-        License.CurrentProductInfo.PathConfig = CHIAVE
-        For Each nome In {"LeggiRuolo.mdb", Path.Combine("Data", "Ruolo.txt"), Path.Combine("Data", "Postel.xls")}
-            File.Copy(Path.Combine(Path.GetDirectoryName(Avvio.Exe), nome), Path.Combine(cartella, Path.GetFileName(nome)))
-        Next
-        ' Closed at once: Mono writes the key now, not on a timer that may outlive it.
-        Using k = Registry.CurrentUser.CreateSubKey(CHIAVE)
-            k.SetValue("NomeDatabase", Path.Combine(cartella, "LeggiRuolo.mdb"))
-        End Using
-        Assert.True(Programma.Prepara())
+        MyBase.New("LeggiRuolo.mdb", Path.Combine("Data", "Ruolo.txt"), Path.Combine("Data", "Postel.xls"))
         ' Counters of a past synchronisation with Tarsu, which a new or deleted flow must clear.
         Dichiarazioni.DB.ExecQry("UPDATE Sincronizzazione SET NumeroRecordSoggettiTarsu=3,NumeroRecordFabbricatiTarsu=4")
     End Sub
-
-    Sub Dispose() Implements IDisposable.Dispose
-        Registry.CurrentUser.DeleteSubKeyTree(CHIAVE, False)
-        Directory.Delete(Path.GetDirectoryName(cartella), True)
-        ProductSettings.Init()
-    End Sub
-
-    Private Shared Function Tabella(sql As String) As String
-        Dim tbl As DataTable = Nothing
-        Dichiarazioni.DB.ExecQry(sql, tbl)
-        Return String.Join(" / ", tbl.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
-    End Function
 
     Private Shared Function Conteggi(ParamArray tabelle() As String) As String
         Return Tabella("SELECT " & String.Join(",", tabelle.Select(Function(t) "(SELECT COUNT(*) FROM " & t & ")")) & " FROM Sincronizzazione")
     End Function
 
-    ''' <summary>
-    ''' Shows frm modally, as frmMain does, and does the user's steps one by one whenever no dialog is open and pronto
-    ''' holds. Message boxes are answered with their default button (their titles are returned); in the file dialog
-    ''' the user types what Scegli queued (the folder, then the file names) and presses Open.
-    ''' </summary>
-    Private Function Usa(frm As Form, pronto As Func(Of Boolean), ParamArray passi() As Action) As List(Of String)
-        Dim titoli As New List(Of String)
-        Dim occupato = False, i = 0, tick = 0
-        Using t As New Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   Dim dialogo = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot frm AndAlso f.Modal)
-                                   Dim nome = dialogo?.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                                   If nome IsNot Nothing Then
-                                       nome.Text = digitare.Dequeue()
-                                       dialogo.BeginInvoke(Sub() dialogo.Controls.OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick())
-                                   ElseIf dialogo IsNot Nothing Then
-                                       titoli.Add(dialogo.Text)
-                                       DirectCast(dialogo.AcceptButton, Button).PerformClick()
-                                   ElseIf Not occupato AndAlso pronto() OrElse tick > 600 Then
-                                       occupato = True
-                                       Dim passo As Action = If(i < passi.Length AndAlso tick <= 600, passi(i), AddressOf frm.Close)
-                                       i += 1
-                                       frm.BeginInvoke(Sub()
-                                                           passo()
-                                                           occupato = False
-                                                       End Sub)
-                                   End If
-                                   tick += 1
-                               End Sub
-            AddHandler frm.Shown, Sub() t.Start()
-            frm.ShowDialog()
-        End Using
-        Return titoli
-    End Function
-
-    ReadOnly digitare As New Queue(Of String)
-
     Private Sub Scegli(frm As Form, ParamArray nomi() As String)
-        digitare.Enqueue(cartella)
+        digitare.Enqueue(cartellaDati)
         digitare.Enqueue(String.Join(" ", nomi.Select(Function(n) """" & n & """")))
         Clic(frm, "btnAggiungi")
     End Sub
 
-    Private Shared Sub Clic(frm As Form, pulsante As String)
-        DirectCast(frm.Controls.Find(pulsante, True)(0), Button).PerformClick()
-    End Sub
-
     Private Shared Function Elenco(frm As Form) As String()
-        Return DirectCast(frm.Controls.Find("lstFileImport", True)(0), ListView).Items.Cast(Of ListViewItem).Select(Function(l) l.Text & " " & l.SubItems(2).Text).ToArray
+        Return Trova(Of ListView)(frm, "lstFileImport").Items.Cast(Of ListViewItem).Select(Function(l) l.Text & " " & l.SubItems(2).Text).ToArray
     End Function
 
     <Fact>
     Sub ImportFlussiRuoloDaFrmImport()
         ' A copy of the L290 file with a letter in a holder's Km (it passes the check, its import fails at line 3
         ' and leaves nothing), and a one-line file that is no L290 flow.
-        Dim righe = File.ReadAllLines(Path.Combine(cartella, "Ruolo.txt"))
+        Dim righe = File.ReadAllLines(Path.Combine(cartellaDati, "Ruolo.txt"))
         righe(2) = righe(2).Remove(93, 6).Insert(93, "00001X")
-        File.WriteAllLines(Path.Combine(cartella, "Errato.txt"), righe)
-        File.WriteAllText(Path.Combine(cartella, "Vuoto.txt"), righe(0))
+        File.WriteAllLines(Path.Combine(cartellaDati, "Errato.txt"), righe)
+        File.WriteAllText(Path.Combine(cartellaDati, "Vuoto.txt"), righe(0))
         Dim frm As New frmImport
         Dim importati As String() = Nothing
-        Dim titoli = Usa(frm, Function() frm.Controls.Find("btnAggiungi", True)(0).Enabled,
+        Dim titoli = Usa(frm, Function() Trova(frm, "btnAggiungi").Enabled,
                          Sub()
-                             frm.Controls.Find("txtCarPrefisso", True)(0).Text = "*"
-                             frm.Controls.Find("txtCarPostFisso", True)(0).Text = "#"
+                             Trova(frm, "txtCarPrefisso").Text = "*"
+                             Trova(frm, "txtCarPostFisso").Text = "#"
                          End Sub,
                          Sub() Scegli(frm, "Ruolo.txt", "Postel.xls", "Errato.txt", "Vuoto.txt"),
                          Sub() Clic(frm, "btnAvviaImport"),
@@ -158,11 +90,11 @@ Public Class RuoloImportTests
     <Fact>
     Sub RiepilogoFlussiEdEliminazione()
         Dim imp As New RuoloImport
-        imp.EseguiImport(Path.Combine(cartella, "Ruolo.txt"))
-        imp.EseguiImportPostel(Path.Combine(cartella, "Postel.xls"), "", "")
+        imp.EseguiImport(Path.Combine(cartellaDati, "Ruolo.txt"))
+        imp.EseguiImportPostel(Path.Combine(cartellaDati, "Postel.xls"), "", "")
         Dim frm As New frmRiepilogoFlussi
-        Dim grd = DirectCast(frm.Controls.Find("grdRiepilogoFlussiRuolo", True)(0), DataGridView)
-        Dim righe = Function() frm.Controls.Find("lblNumeroFlussiImportatiRuolo", True)(0).Text & ": " & String.Join(" / ", grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+        Dim grd = Trova(Of DataGridView)(frm, "grdRiepilogoFlussiRuolo")
+        Dim righe = Function() Trova(frm, "lblNumeroFlussiImportatiRuolo").Text & ": " & String.Join(" / ", grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
         Dim viste As New List(Of String)
         Dim elimina = Sub(riga As Integer)
                           viste.Add(righe())
