@@ -27,7 +27,7 @@ namespace CSharp.Tests
 
         public EncTests()
         {
-            string db = Database();
+            string db = Database(); // first: it runs Avvio, beside which License reads the product list
             License.Init(ProductInfo.ProductType.EntiNonCommerciali);
             License.CurrentProductInfo.PathConfig = CHIAVE;
             ProductConfiguration.Current.SaveConfiguration(ProductConfiguration.CONF_NAME_NOME_DATABASE, db);
