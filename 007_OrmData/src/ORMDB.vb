@@ -84,10 +84,7 @@ Public Class OrmDb
             Case SqlDialect.Access
                 If stringa Is Nothing Then Return "''"
                 Return "'" & stringa.Replace("'", "''").Replace("?", "'& chr(63) &'") & "'"
-            Case SqlDialect.SQLServer
-                If stringa Is Nothing Then Return "''"
-                Return "'" & stringa.Replace("'", "''") & "'"
-            Case SqlDialect.SqlCE
+            Case SqlDialect.SQLServer, SqlDialect.SqlCE
                 If stringa Is Nothing Then Return "''"
                 Return "'" & stringa.Replace("'", "''") & "'"
             Case Else
@@ -238,9 +235,7 @@ Public Class OrmDb
                 Throw New Exception("Mysql IIf non implementato")
             Case SqlDialect.Oracle
                 Throw New Exception("Oracle IIf non implementato")
-            Case SqlDialect.SQLServer
-                Return "CASE" & " " & " WHEN " & condizione & " THEN " & seVero & " ELSE " & seFalso & " END "
-            Case SqlDialect.SqlCE
+            Case SqlDialect.SQLServer, SqlDialect.SqlCE
                 Return "CASE" & " " & " WHEN " & condizione & " THEN " & seVero & " ELSE " & seFalso & " END "
             Case Else
                 Throw New NotImplementedException
