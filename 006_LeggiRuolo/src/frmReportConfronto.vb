@@ -1713,11 +1713,11 @@ Public Class frmReportConfronto
                                 ";"
 
                             testoRiga = testoRiga & _
-                                FormattaValoreCsv(dtFabbricati2.Rows(x)("IndirizzoFabbricato").ToString) & _
+                                FormattaValoreCsv(dtFabbricati2.Rows(x)("Localita").ToString) & _
                                 ";"
 
                             testoRiga = testoRiga & _
-                                FormattaValoreCsv(dtFabbricati2.Rows(x)("Localita").ToString) & _
+                                FormattaValoreCsv(dtFabbricati2.Rows(x)("IndirizzoFabbricato").ToString) & _
                                 ";"
 
                             testoRiga = testoRiga & _
@@ -2129,11 +2129,11 @@ Public Class frmReportConfronto
                                 ";"
 
                             testoRiga = testoRiga & _
-                                FormattaValoreCsv(dtFabbricati2.Rows(x)("IndirizzoFabbricato").ToString) & _
+                                FormattaValoreCsv(dtFabbricati2.Rows(x)("Localita").ToString) & _
                                 ";"
 
                             testoRiga = testoRiga & _
-                                FormattaValoreCsv(dtFabbricati2.Rows(x)("Localita").ToString) & _
+                                FormattaValoreCsv(dtFabbricati2.Rows(x)("IndirizzoFabbricato").ToString) & _
                                 ";"
 
                             testoRiga = testoRiga & _
