@@ -183,7 +183,7 @@ Partial Class frmEsplora
         Me.grdDatiMetriciTarsu.Name = "grdDatiMetriciTarsu"
         Me.grdDatiMetriciTarsu.ReadOnly = True
         Me.grdDatiMetriciTarsu.RowHeadersVisible = False
-        Me.grdDatiMetriciTarsu.RowTemplate.Height = 16
+        Me.grdDatiMetriciTarsu.RowTemplate.Height = 20
         Me.grdDatiMetriciTarsu.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.grdDatiMetriciTarsu.Size = New System.Drawing.Size(908, 102)
         Me.grdDatiMetriciTarsu.TabIndex = 22
@@ -293,7 +293,7 @@ Partial Class frmEsplora
         Me.grdCointestatari.Name = "grdCointestatari"
         Me.grdCointestatari.ReadOnly = True
         Me.grdCointestatari.RowHeadersVisible = False
-        Me.grdCointestatari.RowTemplate.Height = 16
+        Me.grdCointestatari.RowTemplate.Height = 20
         Me.grdCointestatari.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.grdCointestatari.Size = New System.Drawing.Size(908, 70)
         Me.grdCointestatari.TabIndex = 22
@@ -349,7 +349,7 @@ Partial Class frmEsplora
         Me.grdDatiContabili.Name = "grdDatiContabili"
         Me.grdDatiContabili.ReadOnly = True
         Me.grdDatiContabili.RowHeadersVisible = False
-        Me.grdDatiContabili.RowTemplate.Height = 16
+        Me.grdDatiContabili.RowTemplate.Height = 20
         Me.grdDatiContabili.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.grdDatiContabili.Size = New System.Drawing.Size(908, 74)
         Me.grdDatiContabili.TabIndex = 22
@@ -603,7 +603,7 @@ Partial Class frmEsplora
         Me.DataGridView3.Name = "DataGridView3"
         Me.DataGridView3.ReadOnly = True
         Me.DataGridView3.RowHeadersVisible = False
-        Me.DataGridView3.RowTemplate.Height = 16
+        Me.DataGridView3.RowTemplate.Height = 20
         Me.DataGridView3.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.DataGridView3.Size = New System.Drawing.Size(908, 68)
         Me.DataGridView3.TabIndex = 22
@@ -713,7 +713,7 @@ Partial Class frmEsplora
         Me.DataGridView2.Name = "DataGridView2"
         Me.DataGridView2.ReadOnly = True
         Me.DataGridView2.RowHeadersVisible = False
-        Me.DataGridView2.RowTemplate.Height = 16
+        Me.DataGridView2.RowTemplate.Height = 20
         Me.DataGridView2.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.DataGridView2.Size = New System.Drawing.Size(908, 58)
         Me.DataGridView2.TabIndex = 22
@@ -782,7 +782,7 @@ Partial Class frmEsplora
         Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.ReadOnly = True
         Me.DataGridView1.RowHeadersVisible = False
-        Me.DataGridView1.RowTemplate.Height = 16
+        Me.DataGridView1.RowTemplate.Height = 20
         Me.DataGridView1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.DataGridView1.Size = New System.Drawing.Size(908, 74)
         Me.DataGridView1.TabIndex = 22
@@ -1084,7 +1084,7 @@ Partial Class frmEsplora
         Me.grdIntestatari.Name = "grdIntestatari"
         Me.grdIntestatari.ReadOnly = True
         Me.grdIntestatari.RowHeadersVisible = False
-        Me.grdIntestatari.RowTemplate.Height = 16
+        Me.grdIntestatari.RowTemplate.Height = 20
         Me.grdIntestatari.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.grdIntestatari.Size = New System.Drawing.Size(910, 165)
         Me.grdIntestatari.TabIndex = 22

@@ -326,11 +326,11 @@ Public Class frmMain
     End Sub
 
     Public Sub ChiudiFormFiglio(ByVal formChiudere As Object)
-        ' OwnedForms returns an array, so disposing forms inside the loop does not change what is
-        ' being iterated.
-        For Each frm As Form In Me.OwnedForms
+        ' Mono leaves a form shown with ShowDialog(Me) out of OwnedForms (its Owner is set), and never ends the
+        ' modal loop of a form disposed in it: the open forms owned by Me, copied to a list, are closed.
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Owner Is Me).ToList
             If frm.GetType.ToString = formChiudere.GetType.ToString Then
-                frm.Dispose()
+                frm.Close()
             End If
         Next
 

@@ -19,7 +19,8 @@ namespace UIElement.Forms
         {
             InitializeComponent();
             imp = import;
-            InitializeImports();
+            // Mono generates the grid's columns again when the form is first shown: the list is loaded as it loads.
+            Load += (s, e) => InitializeImports();
         }
 
         /// <summary>

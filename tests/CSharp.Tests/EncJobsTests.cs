@@ -101,11 +101,13 @@ namespace CSharp.Tests
             var frm = new frmImportResume(new EncImport());
             var grd = C<DataGridView>(frm, "grdResume");
             Func<string> righe = () => C<Control>(frm, "lblNumeroFlussiImportati").Text + ": " + string.Join(" | ", grd.Rows.Cast<DataGridViewRow>().Select(r => string.Join(",", r.Cells.Cast<DataGridViewCell>().Select(c => c.Value))));
-            string prima = null;
-            var titoli = Usa(frm, () => true, () => { prima = righe(); grd.Rows[0].Selected = true; C<Button>(frm, "btnDelete").PerformClick(); });
+            Func<string> intestazioni = () => string.Join(",", grd.Columns.Cast<DataGridViewColumn>().Select(c => c.HeaderText));
+            string prima = null, intestazioniPrima = null;
+            var titoli = Usa(frm, () => true, () => { prima = righe(); intestazioniPrima = intestazioni(); grd.Rows[0].Selected = true; C<Button>(frm, "btnDelete").PerformClick(); });
 
-            Assert.Equal("Codice,File importato,N°Rec.Testa,N°Rec.Coda,N°Rec.Frontespizio,N°Rec.QuadroA,N°Rec.QuadroB,N°Rec.TestaCD",
-                string.Join(",", grd.Columns.Cast<DataGridViewColumn>().Select(c => c.HeaderText)));
+            // The display headers, as the window opens and after the reload
+            Assert.Equal("Codice,File importato,N°Rec.Testa,N°Rec.Coda,N°Rec.Frontespizio,N°Rec.QuadroA,N°Rec.QuadroB,N°Rec.TestaCD", intestazioniPrima);
+            Assert.Equal(intestazioniPrima, intestazioni());
             Assert.Equal("2: 1,ENC_2020.txt,1,1,2,5,2,2 | 2,ENC_2020.txt,1,1,2,5,2,2", prima);
             Assert.Equal(new[] { "Attenzione" }, titoli);
             Assert.Equal("1: 2,ENC_2020.txt,1,1,2,5,2,2", righe());

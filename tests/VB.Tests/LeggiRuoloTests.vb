@@ -73,7 +73,7 @@ Public Class LeggiRuoloTests
     End Sub
 
     <Fact>
-    Sub ComandoEsploraDatiCFApreEsploraSulCodice()
+    Sub ComandoEsploraDatiCFApreEsploraSulCodiceEChiudeQuellaPrima()
         Accedi("admin")
         Dim comandi = Path.Combine(cartella, ProductLink.FILE_COMANDI)
         Try
@@ -83,6 +83,29 @@ Public Class LeggiRuoloTests
             Assert.Equal("RSSMRA80A01H501U", Trova(esplora, "txtFiltroIntestatarioCodiceFiscale").Text)
             Assert.Same(Principale(), esplora.Owner)
             Assert.StartsWith("*", File.ReadAllText(comandi))
+            ' A second command while the first Esplora is open closes it; the main window is usable after the second.
+            File.WriteAllText(comandi, ProductLink.RUOLO_CMD_ESPLORA_DATI_CF & ",RSSMRA80A01H501U" & vbCrLf)
+            Dim viste As New List(Of frmEsplora), primaAperta As Boolean
+            Using t As New Timer With {.Interval = 50}
+                AddHandler t.Tick, Sub()
+                                       For Each f In Application.OpenForms.OfType(Of frmEsplora).Where(Function(x) x.Visible AndAlso Not viste.Contains(x)).ToList
+                                           viste.Add(f)
+                                           If viste.Count = 1 Then
+                                               File.WriteAllText(comandi, ProductLink.RUOLO_CMD_ESPLORA_DATI_DENOMINAZIONE & ",ROSSI MARIO" & vbCrLf)
+                                           Else
+                                               primaAperta = viste(0).Visible
+                                               f.DialogResult = DialogResult.Cancel
+                                               ' A first one left open is closed too, so that the test ends.
+                                               If primaAperta Then viste(0).DialogResult = DialogResult.Cancel
+                                           End If
+                                       Next
+                                   End Sub
+                t.Start()
+                Attendi(Function() viste.Count = 2 AndAlso Not viste(1).Visible)
+            End Using
+            Assert.False(primaAperta)
+            Assert.Equal("ROSSI MARIO", Trova(viste(1), "txtFiltroIntestatarioDenominazione").Text)
+            Assert.True(Principale().Enabled)
         Finally
             File.Delete(comandi)
         End Try
