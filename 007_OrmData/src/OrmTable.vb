@@ -96,12 +96,16 @@ Public MustInherit Class OrmTable
             If Not transOpened Then
                 Transaction.Commit()
             End If
+            EntityFromDatabase = True
         Catch ex As Exception
             If Not transOpened Then
                 Transaction.Rollback()
             End If
             Throw ex
         Finally
+            If Not transOpened Then
+                Transaction = Nothing
+            End If
             If Not connOpened Then
                 Connection.Close()
                 Connection = Nothing

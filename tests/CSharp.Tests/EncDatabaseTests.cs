@@ -59,6 +59,16 @@ namespace CSharp.Tests
         }
 
         [Fact]
+        public void OrmTableSalvatoDueVolteAggiornaLaRiga()
+        {
+            var f = new Frontespizio { Db = db, IDImport = 1, Denominazione = "Prima" };
+            f.SaveChanges();
+            f.Denominazione = "Seconda";
+            f.SaveChanges();
+            Assert.Equal("1|Seconda", string.Join(" / ", db.Qry("SELECT IDFrontespizio, Denominazione FROM Frontespizio").Rows.Cast<DataRow>().Select(r => r[0] + "|" + r[1])));
+        }
+
+        [Fact]
         public void SqlDiEncExplorer()
         {
             using (DbConnection conn = db.GetNewConnection())
