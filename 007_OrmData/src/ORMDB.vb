@@ -165,16 +165,16 @@ Public Class OrmDb
     ''' </summary>
     Public Function fPad(ByVal campo As String, ByVal lunghezza As Integer, Optional ByVal right As Boolean = False) As String
         If right Then
-            campo = Concat(campo, "".PadRight(lunghezza, "0"c))
+            campo = Concat(campo, "'" & "".PadRight(lunghezza, "0"c) & "'")
         Else
-            campo = Concat("".PadRight(lunghezza, "0"c), campo)
+            campo = Concat("'" & "".PadRight(lunghezza, "0"c) & "'", campo)
         End If
 
         Select Case SelctedSQLDialect
             Case SqlDialect.Access
-                Return (" RIGHT(" & campo & "," & lunghezza.ToString & ")")
+                Return (If(right, " LEFT(", " RIGHT(") & campo & "," & lunghezza.ToString & ")")
             Case SqlDialect.SQLServer
-                Return (" RIGHT(" & campo & "," & lunghezza.ToString & ")")
+                Return (If(right, " LEFT(", " RIGHT(") & campo & "," & lunghezza.ToString & ")")
             Case Else
                 Throw New NotImplementedException
         End Select

@@ -63,6 +63,13 @@ Public Class AccessStandInTests
     End Sub
 
     <Fact>
+    Sub PadFillsTheWholeLength()
+        Dim tbl As DataTable = Nothing
+        db.ExecQry("SELECT " & db.fPad("'7'", 3) & " AS Sx," & db.fPad("'7'", 3, True) & " AS Dx", tbl)
+        Assert.Equal("007|700", tbl.Rows(0)("Sx") & "|" & tbl.Rows(0)("Dx"))
+    End Sub
+
+    <Fact>
     Sub TextWithQuestionMarkAccentsAndOtherCaseReadsBack()
         db.ExecQry("INSERT INTO PosteDati (IDRigaPoste,fIDimport,NOME1,CODFISC) VALUES (1,1," & db.fStr("Perché? l'uomo") & ",'rssmra80a01h501u')")
         Dim tbl As DataTable = Nothing
