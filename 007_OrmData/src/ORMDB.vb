@@ -939,7 +939,8 @@ Public Class OrmDb
                 Try
                     Dim sk As Microsoft.Win32.RegistryKey
                     sk = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(ACCESS_PATH_MAX_LOCKS_PER_FILE)
-                    sk.SetValue(ACCESS_OPTION_MaxLocksPerFile, ACCESS_OPTION_MaxLocksPerFileCheangedValue)
+                    sk.SetValue(ACCESS_OPTION_MaxLocksPerFile, Convert.ToInt32(ACCESS_OPTION_MaxLocksPerFileCheangedValue, 16), Microsoft.Win32.RegistryValueKind.DWord)
+                    sk.Close()
                 Catch ex As Exception
                 End Try
             Case Else
@@ -951,7 +952,8 @@ Public Class OrmDb
                 Try
                     Dim sk As Microsoft.Win32.RegistryKey
                     sk = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(ACCESS_PATH_MAX_LOCKS_PER_FILE)
-                    sk.SetValue(ACCESS_OPTION_MaxLocksPerFile, ACCESS_OPTION_MaxLocksPerFileDefaultValue)
+                    sk.SetValue(ACCESS_OPTION_MaxLocksPerFile, Convert.ToInt32(ACCESS_OPTION_MaxLocksPerFileDefaultValue, 16), Microsoft.Win32.RegistryValueKind.DWord)
+                    sk.Close()
                 Catch ex As Exception
                 End Try
             Case Else
