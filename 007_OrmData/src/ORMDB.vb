@@ -52,25 +52,27 @@ Public Class OrmDb
     Public Function GetSchema(ByVal tipoOggetto As String, ByVal nomeCampoFiltrare As String, ByVal valoreCampoFiltrare As String) As DataTable
         Select Case SelctedSQLDialect
             Case SqlDialect.Access
-                Dim sqlconn As New System.Data.Odbc.OdbcConnection(ConnectionString)
-                sqlconn.Open()
-                Dim tbl As DataTable = sqlconn.GetSchema(tipoOggetto)
-                If nomeCampoFiltrare = "" Then Return tbl
-                Dim dv As New DataView(tbl)
-                dv.RowFilter = nomeCampoFiltrare & "=" & valoreCampoFiltrare
-                Return dv.ToTable
+                Using sqlconn As New System.Data.Odbc.OdbcConnection(ConnectionString)
+                    sqlconn.Open()
+                    Dim tbl As DataTable = sqlconn.GetSchema(tipoOggetto)
+                    If nomeCampoFiltrare = "" Then Return tbl
+                    Dim dv As New DataView(tbl)
+                    dv.RowFilter = nomeCampoFiltrare & "=" & valoreCampoFiltrare
+                    Return dv.ToTable
+                End Using
             Case SqlDialect.Mysql
                 Throw New NotImplementedException
             Case SqlDialect.Oracle
                 Throw New NotImplementedException
             Case SqlDialect.SQLServer
-                Dim sqlconn As New SqlClient.SqlConnection(ConnectionString)
-                sqlconn.Open()
-                Dim tbl As DataTable = sqlconn.GetSchema(tipoOggetto)
-                If nomeCampoFiltrare = "" Then Return tbl
-                Dim dv As New DataView(tbl)
-                dv.RowFilter = nomeCampoFiltrare & "=" & valoreCampoFiltrare
-                Return dv.ToTable
+                Using sqlconn As New SqlClient.SqlConnection(ConnectionString)
+                    sqlconn.Open()
+                    Dim tbl As DataTable = sqlconn.GetSchema(tipoOggetto)
+                    If nomeCampoFiltrare = "" Then Return tbl
+                    Dim dv As New DataView(tbl)
+                    dv.RowFilter = nomeCampoFiltrare & "=" & valoreCampoFiltrare
+                    Return dv.ToTable
+                End Using
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -474,18 +476,20 @@ Public Class OrmDb
             Case SqlDialect.Mysql
             Case SqlDialect.Oracle
             Case SqlDialect.SQLServer
-                Dim sqlconn As New SqlClient.SqlConnection(ConnectionString)
-                sqlconn.Open()
-                Dim SqlCommand As New SqlClient.SqlCommand(sql, sqlconn)
-                SqlCommand.CommandTimeout = MAX_TIMEOUT_SQL
-                SqlCommand.ExecuteNonQuery()
-                sqlconn.Close()
+                Using sqlconn As New SqlClient.SqlConnection(ConnectionString)
+                    sqlconn.Open()
+                    Dim SqlCommand As New SqlClient.SqlCommand(sql, sqlconn)
+                    SqlCommand.CommandTimeout = MAX_TIMEOUT_SQL
+                    SqlCommand.ExecuteNonQuery()
+                    sqlconn.Close()
+                End Using
             Case SqlDialect.SqlCE
-                Dim sqlconn As New SqlServerCe.SqlCeConnection(ConnectionString)
-                sqlconn.Open()
-                Dim SqlCommand As New SqlServerCe.SqlCeCommand(sql, sqlconn)
-                SqlCommand.ExecuteNonQuery()
-                sqlconn.Close()
+                Using sqlconn As New SqlServerCe.SqlCeConnection(ConnectionString)
+                    sqlconn.Open()
+                    Dim SqlCommand As New SqlServerCe.SqlCeCommand(sql, sqlconn)
+                    SqlCommand.ExecuteNonQuery()
+                    sqlconn.Close()
+                End Using
         End Select
         If EnableLog Then LogMethod.Invoke(sql)
     End Sub
@@ -537,12 +541,13 @@ Public Class OrmDb
 
             Case SqlDialect.SQLServer
                 If connessioneUtilizzare Is Nothing Then
-                    Dim sqlconn As New SqlClient.SqlConnection(ConnectionString)
-                    sqlconn.Open()
-                    Dim sqladapter As New SqlClient.SqlDataAdapter(sql, sqlconn)
-                    sqladapter.SelectCommand.CommandTimeout = MAX_TIMEOUT_SQL
-                    sqladapter.Fill(tbl)
-                    sqlconn.Close()
+                    Using sqlconn As New SqlClient.SqlConnection(ConnectionString)
+                        sqlconn.Open()
+                        Dim sqladapter As New SqlClient.SqlDataAdapter(sql, sqlconn)
+                        sqladapter.SelectCommand.CommandTimeout = MAX_TIMEOUT_SQL
+                        sqladapter.Fill(tbl)
+                        sqlconn.Close()
+                    End Using
                 Else
                     Dim sqladapter As New SqlClient.SqlDataAdapter(sql, connessioneUtilizzare)
                     sqladapter.SelectCommand.Transaction = transazioneUtilizzare
@@ -551,11 +556,12 @@ Public Class OrmDb
                 End If
             Case SqlDialect.SqlCE
                 If connessioneUtilizzare Is Nothing Then
-                    Dim sqlconn As New SqlServerCe.SqlCeConnection(ConnectionString)
-                    sqlconn.Open()
-                    Dim sqladapter As New SqlServerCe.SqlCeDataAdapter(sql, sqlconn)
-                    sqladapter.Fill(tbl)
-                    sqlconn.Close()
+                    Using sqlconn As New SqlServerCe.SqlCeConnection(ConnectionString)
+                        sqlconn.Open()
+                        Dim sqladapter As New SqlServerCe.SqlCeDataAdapter(sql, sqlconn)
+                        sqladapter.Fill(tbl)
+                        sqlconn.Close()
+                    End Using
                 Else
                     Dim sqladapter As New SqlServerCe.SqlCeDataAdapter(sql, connessioneUtilizzare)
                     sqladapter.SelectCommand.Transaction = transazioneUtilizzare
