@@ -124,7 +124,7 @@ Public Class OrmDb
             Case SqlDialect.Access
                 Return valore
             Case SqlDialect.SQLServer
-                Return String.Concat(IIf(IsNumeric(valore), fCnLng(valore), Interaction.IIf(desc, "-9223372036854775807", "9223372036854775807")) & ",", valore) & Interaction.IIf(desc, " DESC", "")
+                Return String.Concat(IIf(IsNumeric(valore), fCnLng(valore), Interaction.IIf(desc, "-9223372036854775807", "9223372036854775807")) & Interaction.IIf(desc, " DESC", "") & ",", valore) & Interaction.IIf(desc, " DESC", "")
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -135,7 +135,7 @@ Public Class OrmDb
             Case SqlDialect.Access
                 Return " FORMAT (" & campo & ", '##0.00')"
             Case SqlDialect.SQLServer
-                Return " REPLACE(CAST(" & campo & " AS DECIMAL(12,2)),',',',') "
+                Return " REPLACE(CAST(" & campo & " AS DECIMAL(12,2)),'.',',') "
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -145,7 +145,7 @@ Public Class OrmDb
     Public Function fImpR(ByVal campo As String, ByVal numDecimali As Integer) As String
         Select Case SelctedSQLDialect
             Case SqlDialect.SQLServer
-                Return " REPLACE(CAST(CAST(" & campo & " AS DECIMAL(12," & numDecimali & "))/" & (10 ^ numDecimali) & " AS DECIMAL(12," & numDecimali & ")),',',',')"
+                Return " REPLACE(CAST(CAST(" & campo & " AS DECIMAL(12," & numDecimali & "))/" & (10 ^ numDecimali) & " AS DECIMAL(12," & numDecimali & ")),'.',',')"
             Case Else
                 Throw New NotImplementedException
         End Select
@@ -897,7 +897,7 @@ Public Class OrmDb
                 Dim sqlconn As New SqlClient.SqlConnection(ConnectionString)
                 sqlconn.Open()
                 Dim sqladapter As New SqlClient.SqlDataAdapter(sql, sqlconn)
-                sqladapter.Fill(tbl)
+                sqladapter.FillSchema(tbl, SchemaType.Source)
                 sqlconn.Close()
             Case Else
                 Throw New NotImplementedException("ExecQeySchema non implementato")
