@@ -18,6 +18,7 @@ Public Class SharedHelpersTests
         Assert.True(SharedHelpers.IsDate("31/12/2020"))
         Assert.False(SharedHelpers.IsDate("31/12/1800"))
         Assert.False(SharedHelpers.IsDate(""))
+        Assert.True(SharedHelpers.IsDate("12/31/2020", SharedHelpers.FormatoData.Inglese))
         Assert.Equal("01/02/1980", SharedHelpers.FormattaData("010280", SharedHelpers.FormatoData.GGMMAA19))
         Assert.Equal("01/02/2020", SharedHelpers.FormattaData("010220", SharedHelpers.FormatoData.GGMMAA20))
         Assert.Equal("31/12/2020", SharedHelpers.FormattaData("12/31/2020", SharedHelpers.FormatoData.Inglese))
@@ -32,8 +33,15 @@ Public Class SharedHelpersTests
         Assert.Equal("1234,50", SharedHelpers.FormattaImporti("1234.5"))
         Assert.Equal("1234,50", SharedHelpers.FormattaVirgola("1234,5"))
         Assert.Equal("", SharedHelpers.FormattaImporti("abc"))
+        Assert.Equal("1234,50", SharedHelpers.FormattaImporti("1.234,50"))
+        Assert.Equal(1234.5, SharedHelpers.CnDoubleN("€ 1.234,50"))
         Assert.True(SharedHelpers.isLong("00012"))
         Assert.False(SharedHelpers.isLong("12,5"))
+    End Sub
+
+    <Fact>
+    Sub ProtectedTextComesBackWhole()
+        Assert.Equal("Città più", Crypt.Unprotect(Crypt.Protect("Città più")))
     End Sub
 
     <Fact>

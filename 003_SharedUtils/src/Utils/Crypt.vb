@@ -17,7 +17,7 @@ Public Class Crypt
     Public Shared Function Protect(val As String) As String
         ' CurrentUser scope means only the same Windows user profile can decrypt the result.
         Return Convert.ToBase64String(ProtectedData.Protect( _
-           Encoding.ASCII.GetBytes(val), _
+           Encoding.UTF8.GetBytes(val), _
            Encoding.ASCII.GetBytes(KEY), _
            DataProtectionScope.CurrentUser))
     End Function
@@ -28,7 +28,7 @@ Public Class Crypt
     ''' <param name="val">Encoded string</param>
     ''' <returns>Un-encoded String</returns>
     Public Shared Function Unprotect(val As String) As String
-        Return Encoding.ASCII.GetString(ProtectedData.Unprotect( _
+        Return Encoding.UTF8.GetString(ProtectedData.Unprotect( _
            Convert.FromBase64String(val), _
            Encoding.ASCII.GetBytes(KEY), _
            DataProtectionScope.CurrentUser))

@@ -132,11 +132,12 @@ Public Class SharedHelpers
             Return True
          Else
             ' For other formats, empty text or a year before 1850 is invalid, and parsing uses the
-            ' current culture. Nothing makes ToString throw, which is caught and gives False.
+            ' current culture, or month first for Inglese. Nothing makes ToString throw, which is
+            ' caught and gives False.
             If data.ToString() = "" Then
                Return False
             End If
-            Dim d As DateTime = DateTime.Parse(data)
+            Dim d As DateTime = DateTime.Parse(data, If(formato = FormatoData.Inglese, System.Globalization.CultureInfo.GetCultureInfo("en-US"), System.Globalization.CultureInfo.CurrentCulture))
             If d.Year < 1850 Then
                Return False
             End If
@@ -152,12 +153,12 @@ Public Class SharedHelpers
    End Function
 
    Public Shared Function cnDouble(val As Object) As Double
-      If val.ToString().Contains("€") Then
-         val = val.Replace("€", "").Replace(".", "").Replace(" ", "")
+      If val.ToString().Contains("€") OrElse val.ToString().Contains(",") Then
+         val = val.ToString().Replace("€", "").Replace(".", "").Replace(" ", "")
       End If
       ' The String result is converted to Double on return using the current culture, so ',' must
-      ' be the decimal separator. Under an Italian culture '€ 1.234,50' becomes '1234,50' and
-      ' returns 1234.5. This late binding needs Option Strict Off.
+      ' be the decimal separator. Under an Italian culture '€ 1.234,50' and '1.234,50' become
+      ' '1234,50' and return 1234.5. This late binding needs Option Strict Off.
       Return val.ToString().Replace(".", ",")
    End Function
 
@@ -283,47 +284,50 @@ Public Class SharedHelpers
       ' Overwrites an earlier export of the same name. The text is written in the system ANSI code
       ' page, and the meta tag below declares iso-8859-1.
       Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) & "\Temp\" & nome, False, System.Text.Encoding.Default)
-      sw.WriteLine("<html>")
-      sw.WriteLine("<head>")
-      sw.WriteLine("<style>")
-      sw.WriteLine("body")
-      sw.WriteLine("{")
-      sw.WriteLine("margin: 0; ")
-      sw.WriteLine("padding: 0;")
-      sw.WriteLine("}")
-      sw.WriteLine("</style>")
-      sw.WriteLine("<meta http-equiv=""Content-Type"" content=""text/html; iso-8859-1"" />")
-      sw.WriteLine("<meta http-equiv=""Content-Language"" content=""it"" />")
-      sw.WriteLine("</head>")
-      sw.WriteLine("<body>")
-      sw.WriteLine("<h1 align='center'>" & intestazione & "</h1>")
-      sw.WriteLine("<table cellspacing=""0"" cellpadding=""0"" style='font-size:" & fontsize.ToString() & "px;width:720;' align='center'>")
+      Try
+         sw.WriteLine("<html>")
+         sw.WriteLine("<head>")
+         sw.WriteLine("<style>")
+         sw.WriteLine("body")
+         sw.WriteLine("{")
+         sw.WriteLine("margin: 0; ")
+         sw.WriteLine("padding: 0;")
+         sw.WriteLine("}")
+         sw.WriteLine("</style>")
+         sw.WriteLine("<meta http-equiv=""Content-Type"" content=""text/html; iso-8859-1"" />")
+         sw.WriteLine("<meta http-equiv=""Content-Language"" content=""it"" />")
+         sw.WriteLine("</head>")
+         sw.WriteLine("<body>")
+         sw.WriteLine("<h1 align='center'>" & intestazione & "</h1>")
+         sw.WriteLine("<table cellspacing=""0"" cellpadding=""0"" style='font-size:" & fontsize.ToString() & "px;width:720;' align='center'>")
 
-      'Intestazione
-      sw.WriteLine("<tr>")
-      For Each col As DataGridViewColumn In grd.Columns
-         If col.Visible Then
-            sw.WriteLine("<td><b>" & col.HeaderText & "</b></td>")
-         End If
-      Next
-      sw.WriteLine("</tr>")
-
-      'Righe
-      For Each row As DataGridViewRow In grd.Rows
+         'Intestazione
          sw.WriteLine("<tr>")
          For Each col As DataGridViewColumn In grd.Columns
             If col.Visible Then
-               ' Each visible cell's Value must be non-null, since ToString is called on it.
-               sw.WriteLine("<td>" & row.Cells(col.Name).Value.ToString() & "</td>")
+               sw.WriteLine("<td><b>" & col.HeaderText & "</b></td>")
             End If
          Next
          sw.WriteLine("</tr>")
-      Next
 
-      sw.WriteLine("</table>")
-      sw.WriteLine("</body>")
-      sw.WriteLine("</html>")
-      sw.Close()
+         'Righe
+         For Each row As DataGridViewRow In grd.Rows
+            sw.WriteLine("<tr>")
+            For Each col As DataGridViewColumn In grd.Columns
+               If col.Visible Then
+                  ' Each visible cell's Value must be non-null, since ToString is called on it.
+                  sw.WriteLine("<td>" & row.Cells(col.Name).Value.ToString() & "</td>")
+               End If
+            Next
+            sw.WriteLine("</tr>")
+         Next
+
+         sw.WriteLine("</table>")
+         sw.WriteLine("</body>")
+         sw.WriteLine("</html>")
+      Finally
+         sw.Close()
+      End Try
 
       Return System.IO.Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) & "\Temp\" & nome
    End Function
@@ -495,7 +499,7 @@ Public Class SharedHelpers
       End If
       ' Always two decimals and no group separators. Under an Italian culture 1234.5 becomes
       ' '1234,50'.
-      Return Format(cnDouble(importo.Replace(".", ",")), "#########0.#0")
+      Return Format(cnDouble(importo), "#########0.#0")
    End Function
 
    Public Shared Function FormattaImportiVisualizza(importo As String) As String
@@ -503,14 +507,14 @@ Public Class SharedHelpers
          Return ""
       End If
       ' The currency symbol, grouping and decimals come from the current culture.
-      Return String.Format("{0:C}", cnDouble(importo.Replace(".", ",")))
+      Return String.Format("{0:C}", cnDouble(importo))
    End Function
    Public Shared Function FormattaVirgola(importo As String) As String
       If Not isDouble(importo) Then
          Return ""
       End If
       ' Gives the same result as FormattaImporti.
-      Return Format(cnDouble(importo.Replace(".", ",")), "#########0.#0")
+      Return Format(cnDouble(importo), "#########0.#0")
    End Function
 
    Public Shared Sub MenuStripDisabilitaSeSottomenuVuoti(obj As ToolStripItemCollection)
@@ -577,7 +581,7 @@ Public Class SharedHelpers
          Return Nothing
       Else
          If isDouble(val) Then
-            Return Double.Parse(val)
+            Return Double.Parse(val.Replace("€", ""))
          Else
             Throw (New ArgumentException("CnDoubleN: val non è un numero"))
          End If
