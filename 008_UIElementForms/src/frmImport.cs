@@ -260,6 +260,7 @@ namespace UIElement.Forms
             this.Name = "frmImport";
             this.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen;
             this.Text = "Import dati";
+            this.FormClosing += new System.Windows.Forms.FormClosingEventHandler(this.frmImport_FormClosing);
             this.GroupBox1.ResumeLayout(false);
             this.ResumeLayout(false);
             this.PerformLayout();
@@ -423,6 +424,15 @@ namespace UIElement.Forms
             }
 
             this.Close();
+        }
+
+        private void frmImport_FormClosing(object sender, FormClosingEventArgs e)
+        {
+            if (importInCorso == true)
+            {
+                MessageBox.Show("Attendere la fine dell'import", "Import in corso", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+                e.Cancel = true;
+            }
         }
 
         /// <summary>

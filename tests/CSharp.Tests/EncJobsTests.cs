@@ -69,13 +69,14 @@ namespace CSharp.Tests
             var frm = new frmImport(imp);
             var messaggi = new List<string>();
             var aRiga = imp.ImportMessage;
-            imp.ImportMessage = (m, f) => { messaggi.Add(m); aRiga(m, f); };
+            // At the first line imported the user closes the window from its title bar: it stays open while the import runs
+            imp.ImportMessage = (m, f) => { messaggi.Add(m); if (messaggi.Count == 1) frm.Invoke((Action)frm.Close); aRiga(m, f); };
             // The files picked in the dialog of btnAggiungi
             frm.OpenFileDialog1.FileName = "\"ENC_2020.txt\" \"ERRATO.txt\"";
             frm.OpenFileDialog1.InitialDirectory = cartella;
             var titoli = Usa(frm, () => frm.btnChiudi.Enabled, frm.btnAggiungi.PerformClick, frm.btnAvviaImport.PerformClick);
 
-            Assert.Equal(new[] { "Open", "Attenzione", "Import avvenuto" }, titoli);
+            Assert.Equal(new[] { "Open", "Attenzione", "Import in corso", "Import avvenuto" }, titoli);
             Assert.Equal(new[] { "ENC_2020.txt Import completato con successo", "ERRATO.txt Import non riuscito: Riga 2, campo ProgressivoModulo" },
                 frm.lstFileImport.Items.Cast<ListViewItem>().Select(l => l.Text + " " + l.SubItems[2].Text.Split(':').Take(2).Aggregate((a, b) => a + ":" + b)));
             Assert.Equal(Enumerable.Range(1, 11).Select(n => "Import riga " + n + " di 11"), messaggi.Take(11));
