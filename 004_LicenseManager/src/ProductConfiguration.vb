@@ -283,7 +283,7 @@ Public NotInheritable Class ProductConfiguration
             If Not String.IsNullOrWhiteSpace(dbPath) AndAlso File.Exists(dbPath) Then
                 Dim dbNewPath = Fn.FindFileMaxSize(Path.GetDirectoryName(dbPath), License.CurrentProductInfo.ProductDB)
                 If String.IsNullOrWhiteSpace(dbNewPath) Then
-                    dbNewPath = Fn.FindFileMaxSize(Directory.GetParent(dbPath).Parent.FullName, License.CurrentProductInfo.ProductDB)
+                    dbNewPath = Fn.FindFileMaxSize(Directory.GetParent(dbPath).Parent?.FullName, License.CurrentProductInfo.ProductDB)
                 End If
                 If Not String.IsNullOrWhiteSpace(dbNewPath) AndAlso File.Exists(dbNewPath) Then
                     Current.SaveConfiguration(ConfNameNomeDatabase, dbNewPath)

@@ -105,6 +105,20 @@ Public Class LicenseManagerTests
     End Sub
 
     <Fact>
+    Sub DatabaseInUnaCartellaDellaRadiceNonFaCercareInTuttoIlDisco()
+        ' The temporary folder sits under the root: the search above it would scan the whole disk.
+        Dim db = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".mdb")
+        File.WriteAllText(db, "")
+        Try
+            License.CurrentProductInfo.ProductDB = Guid.NewGuid().ToString() & ".mdb"
+            ScriviChiave("NomeDatabase", db)
+            Assert.False(ProductConfiguration.CheckAutomaticDBConfiguration())
+        Finally
+            File.Delete(db)
+        End Try
+    End Sub
+
+    <Fact>
     Sub CollegamentiElencaIProdottiCollegatiConIlPercorso()
         ProductLink.SaveProductLink(ProductInfo.ProductType.Gedat, "/opt/Gedat/Gedat.exe")
         Using frm As New frmConfigureLink
