@@ -164,7 +164,7 @@ Public Class ProductLink
     Public Shared Function GetParams(parName) As String
         Dim args As String() = Environment.GetCommandLineArgs
         For Each a As String In args
-            If a.Substring(0, 3).ToUpper = parName Then
+            If a.Length >= 3 AndAlso a.Substring(0, 3).ToUpper = parName Then
                 Return a.Substring(3)
             End If
         Next

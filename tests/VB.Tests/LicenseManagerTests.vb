@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Reflection
+Imports System.Reflection.Emit
 Imports LicenseManager
 Imports Microsoft.VisualBasic.PowerPacks
 Imports Microsoft.Win32
@@ -102,6 +104,27 @@ Public Class LicenseManagerTests
         Finally
             File.Delete(Path.Combine(cartella, ProductLink.FILE_COMANDI))
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' GetParams reads the process's own arguments: a program written here runs it with a short one before /L_.
+    ''' </summary>
+    <Fact>
+    Sub UnArgomentoCortoNonFermaLaLetturaDeiParametri()
+        Dim ab = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("Parametri"), AssemblyBuilderAccess.Save, cartella)
+        Dim tb = ab.DefineDynamicModule("Parametri", "Parametri.exe").DefineType("Parametri")
+        Dim main = tb.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, GetType(Void), Type.EmptyTypes)
+        Dim il = main.GetILGenerator()
+        il.Emit(OpCodes.Ldstr, ProductLink.CMD_COMANDO_LICENZA)
+        il.Emit(OpCodes.Call, GetType(ProductLink).GetMethod("GetParams"))
+        il.Emit(OpCodes.Call, GetType(Console).GetMethod("WriteLine", {GetType(String)}))
+        il.Emit(OpCodes.Ret)
+        tb.CreateType()
+        ab.SetEntryPoint(main)
+        ab.Save("Parametri.exe")
+        Using p = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(cartella, "Parametri.exe") & """ -a /L_ROMA") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.Equal("ROMA", p.StandardOutput.ReadToEnd().Trim())
+        End Using
     End Sub
 
     <Fact>
