@@ -15,7 +15,11 @@ Public Class ProductConnection
     Public Shared Function GetProductConnection(pro As ProductInfo.ProductType) As String
         Try
 
-            Dim dbPath As Object = Registry.CurrentUser.OpenSubKey(License.CurrentProductInfo.PathConfig).GetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).ConnectionRegistryName & If(ProductConfiguration.Current.LicenzaUtilizzata IsNot Nothing, ProductConfiguration.Current.LicenzaUtilizzata.Indice.ToString(), ""))
+            ' A missing key (first run) reads as no stored path.
+            Dim dbPath As Object = Nothing
+            Using key = Registry.CurrentUser.OpenSubKey(License.CurrentProductInfo.PathConfig)
+                If key IsNot Nothing Then dbPath = key.GetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).ConnectionRegistryName & If(ProductConfiguration.Current.LicenzaUtilizzata IsNot Nothing, ProductConfiguration.Current.LicenzaUtilizzata.Indice.ToString(), ""))
+            End Using
 
             If String.IsNullOrWhiteSpace(dbPath) Then
                 dbPath = Fn.FindFileMaxSize(Path.GetDirectoryName(ProductConfiguration.Current.NomeDatabase), ProductSettings.Current.GetProductInfo(pro).ProductDB)

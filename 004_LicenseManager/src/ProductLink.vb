@@ -14,7 +14,11 @@ Public Class ProductLink
 
     Public Shared Function GetProductLink(pro As ProductInfo.ProductType) As String
         Try
-            Dim val = Registry.CurrentUser.OpenSubKey(License.CurrentProductInfo.PathConfig).GetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).LinkRegistryName)
+            ' A missing key (first run) reads as no stored path.
+            Dim val As Object = Nothing
+            Using key = Registry.CurrentUser.OpenSubKey(License.CurrentProductInfo.PathConfig)
+                If key IsNot Nothing Then val = key.GetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).LinkRegistryName)
+            End Using
             If val Is Nothing OrElse val = "" Then
                 val = FindFileMaxSize(ProductLinkRoot, ProductSettings.Current.GetProductInfo(pro).ProductEXE)
                 If val IsNot Nothing AndAlso val <> "" Then

@@ -106,6 +106,14 @@ Public Class LicenseManagerTests
         End Try
     End Sub
 
+    <Fact>
+    Sub AlPrimoAvvioIlCollegamentoSiCercaESiSalva()
+        Registry.CurrentUser.DeleteSubKeyTree(CHIAVE)
+        Dim exe = ProductLink.GetProductLink(ProductInfo.ProductType.LeggiRuolo)
+        Assert.Equal(Path.Combine(cartella, "LeggiRuolo.exe"), exe)
+        Assert.Equal(exe, LeggiChiave("LinkLeggiRuolo"))
+    End Sub
+
     ''' <summary>
     ''' GetParams reads the process's own arguments: a program written here runs it with a short one before /L_.
     ''' </summary>
