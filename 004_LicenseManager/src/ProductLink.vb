@@ -76,7 +76,7 @@ Public Class ProductLink
         Dim contenuto As String = ""
         contenuto = azioneInviare.Comando
         For i As Integer = 0 To azioneInviare.Parametri.Count - 1
-            contenuto = contenuto & CAR_SEPARATORE & azioneInviare.Parametri(i).Replace(CAR_SEPARATORE, ".")
+            contenuto = contenuto & CAR_SEPARATORE & azioneInviare.Parametri(i).Replace(CAR_SEPARATORE, CAR_ESCAPESEPARATORE)
         Next
 
         Dim contenutoOld As String = ""
