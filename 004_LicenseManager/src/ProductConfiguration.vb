@@ -196,6 +196,7 @@ Public NotInheritable Class ProductConfiguration
         Dim nomeDb As Object = Nothing
         If Key IsNot Nothing Then
             nomeDb = key.GetValue(CONF_NAME_NOME_DATABASE)
+            key.Close()
         End If
 
         ' A missing or blank path opens the dialog without asking; a path to a missing file asks
@@ -279,7 +280,10 @@ Public NotInheritable Class ProductConfiguration
     Public Shared Function CheckAutomaticDBConfiguration() As Boolean
         Dim findedAutDbPath As Boolean = False
         For Each product In ProductSettings.Current.ProductList
-            Dim dbPath = Registry.CurrentUser.CreateSubKey(product.PathConfig).GetValue(ConfNameNomeDatabase)
+            Dim dbPath As Object
+            Using key = Registry.CurrentUser.CreateSubKey(product.PathConfig)
+                dbPath = key.GetValue(ConfNameNomeDatabase)
+            End Using
             If Not String.IsNullOrWhiteSpace(dbPath) AndAlso File.Exists(dbPath) Then
                 Dim dbNewPath = Fn.FindFileMaxSize(Path.GetDirectoryName(dbPath), License.CurrentProductInfo.ProductDB)
                 If String.IsNullOrWhiteSpace(dbNewPath) Then

@@ -45,8 +45,9 @@ Public Class ProductConnection
     ''' First throws when the product is not in ProductList.
     ''' </summary>
     Public Shared Sub SaveProducConnection(pro As ProductInfo.ProductType, path As String)
-        Dim myKey = Registry.CurrentUser.CreateSubKey(License.CurrentProductInfo.PathConfig)
-        myKey.SetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).ConnectionRegistryName & If(ProductConfiguration.Current.LicenzaUtilizzata IsNot Nothing, ProductConfiguration.Current.LicenzaUtilizzata.Indice.ToString(), ""), path)
+        Using myKey = Registry.CurrentUser.CreateSubKey(License.CurrentProductInfo.PathConfig)
+            myKey.SetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).ConnectionRegistryName & If(ProductConfiguration.Current.LicenzaUtilizzata IsNot Nothing, ProductConfiguration.Current.LicenzaUtilizzata.Indice.ToString(), ""), path)
+        End Using
     End Sub
 
     ''' <summary>

@@ -49,6 +49,7 @@ Public Class frmConfigureConnection
             parentItem.Controls("lblConnesso").Visible = True
             parentItem.Controls("lblNonConnesso").Visible = Not parentItem.Controls("lblConnesso").Visible
         End If
+        dialog.Dispose()
     End Sub
 
     Private Sub btnClean_Click(sender As Object, e As EventArgs) Handles btnClean.Click

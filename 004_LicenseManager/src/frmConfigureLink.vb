@@ -44,6 +44,7 @@ Public Class frmConfigureLink
             ProductLink.SaveProductLink(CType(product.ProductID, ProductInfo.ProductType), ofd.FileName)
             parent.Controls("txtDatabaseExe").Text = ofd.FileName
         End If
+        ofd.Dispose()
 
 
     End Sub
