@@ -14,7 +14,11 @@ Public Class ProductLink
 
     Public Shared Function GetProductLink(pro As ProductInfo.ProductType) As String
         Try
-            Dim val = Registry.CurrentUser.OpenSubKey(License.CurrentProductInfo.PathConfig).GetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).LinkRegistryName)
+            ' A missing key (first run) reads as no stored path.
+            Dim val As Object = Nothing
+            Using key = Registry.CurrentUser.OpenSubKey(License.CurrentProductInfo.PathConfig)
+                If key IsNot Nothing Then val = key.GetValue(ProductSettings.Current.ProductList.First(Function(x) x.ProductID = pro).LinkRegistryName)
+            End Using
             If val Is Nothing OrElse val = "" Then
                 val = FindFileMaxSize(ProductLinkRoot, ProductSettings.Current.GetProductInfo(pro).ProductEXE)
                 If val IsNot Nothing AndAlso val <> "" Then
@@ -72,7 +76,7 @@ Public Class ProductLink
         Dim contenuto As String = ""
         contenuto = azioneInviare.Comando
         For i As Integer = 0 To azioneInviare.Parametri.Count - 1
-            contenuto = contenuto & CAR_SEPARATORE & azioneInviare.Parametri(i).Replace(CAR_SEPARATORE, ".")
+            contenuto = contenuto & CAR_SEPARATORE & azioneInviare.Parametri(i).Replace(CAR_SEPARATORE, CAR_ESCAPESEPARATORE)
         Next
 
         Dim contenutoOld As String = ""
@@ -164,7 +168,7 @@ Public Class ProductLink
     Public Shared Function GetParams(parName) As String
         Dim args As String() = Environment.GetCommandLineArgs
         For Each a As String In args
-            If a.Substring(0, 3).ToUpper = parName Then
+            If a.Length >= 3 AndAlso a.Substring(0, 3).ToUpper = parName Then
                 Return a.Substring(3)
             End If
         Next
