@@ -133,6 +133,9 @@ namespace CSharp.Tests
             File.Delete(pdf);
             Assert.Contains("SOCIETÀ DI MUTUO SOCCORSO", testo);
             Assert.Contains("80012345678", testo);
+            // A declaration without Quadri C and D prints too
+            Declarations.DB.ExecQry("DELETE FROM QuadroCD WHERE IDFrontespizio=2");
+            File.Delete(new PrintManager().GetPdfTempFile(2));
 
             // EncExportCSV: one row per record, the columns in the models' order
             string csv = Path.Combine(cartella, "export.csv");

@@ -102,7 +102,10 @@ namespace EncModel.Services
             #region QuadroC
 
             AddModelPage(doc, pageBackgroundPath + @"5.jpg");
-            PrintFields(5, obj.QuadriCD[0], 0, cb);
+            if (obj.QuadriCD.Count > 0)
+            {
+                PrintFields(5, obj.QuadriCD[0], 0, cb);
+            }
 
             #endregion
 
