@@ -31,7 +31,7 @@ namespace CSharp.Tests
             // A header, two declarations (Frontespizio, QuadroA lines of three modules, QuadroB, QuadroCD), a trailer;
             // 1898-character lines in Windows-1252 with the values at the models' offsets.
             File.WriteAllLines(fileEnc, new[] {
-                Riga(0, "0", 15, "ENC1601", 521, "00010001"),
+                Riga(0, "0", 15, "ENC1601", 22, "01234567890", 521, "00010001"),
                 Riga(Dich("B", "80012345678", 89, "20202019H501ROMA", 151, "SOCIETÀ DI MUTUO SOCCORSO", 211, "80012345678", 491, "ROSSI", 515, "MARIO", 535, "M05031970", 695, "000000004000000001")),
                 Riga(Dich("C", "80012345678", 89, "0001", 205, "12", 223, "A/2", 359, "0002", 475, "13", 493, "C/6", 629, "0003", 745, "14", 763, "C/2", 900, "VINCOLO STORICO")),
                 Riga(Dich("C", "80012345678", 89, "0004", 205, "15", 223, "B/1")),
@@ -81,7 +81,7 @@ namespace CSharp.Tests
             Assert.Equal(Enumerable.Range(1, 11).Select(n => "Import riga " + n + " di 11"), messaggi.Take(11));
             // One Import row per file; every record keeps its keys: IDImport, IDTesta, IDFrontespizio
             Assert.Equal("1,ENC_2020.txt | 2,ERRATO.txt", Tabella("SELECT * FROM Import"));
-            Assert.Equal("1,1,0,ENC16,01,NC1601,1,1, | 2,2,0,,,,0,0,", Tabella("SELECT * FROM Testa"));
+            Assert.Equal("1,1,0,ENC16,01,01234567890,1,1, | 2,2,0,,,,0,0,", Tabella("SELECT * FROM Testa"));
             Assert.Equal("1,1,1,80012345678,SOCIETÀ DI MUTUO SOCCORSO,2020,05/03/1970 00:00:00,4,1 | 2,1,1,90012345670,ASSOCIAZIONE SPORTIVA,2020,,0,0",
                 Tabella("SELECT IDFrontespizio, IDImport, IDTesta, CodiceFiscale, Denominazione, AnnoDichiarazione, DataNascitaRappresentante, NumeroImmobiliQuadroA, NumeroImmobiliQuadroB FROM Frontespizio"));
             // The three modules of one line, each with the line's own fields; the empty modules are gone

@@ -13,7 +13,7 @@ CREATE TABLE Testa (
     TipoRecord NVARCHAR(1),
     CodiceFornitura NVARCHAR(5),
     TipoFornitore NVARCHAR(2),
-    CodiceFiscalefornitore NVARCHAR(6),
+    CodiceFiscalefornitore NVARCHAR(16),
     ProgressivoInvioTelematico BIGINT,
     NumeroTotaleInviiTelematici BIGINT,
     SpazioRiservatoServizioTelematico NVARCHAR(200)

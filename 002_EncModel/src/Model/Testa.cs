@@ -32,7 +32,7 @@ namespace EncModel.Model
         [OrmColumnDefinition("", null, false)]
         public string TipoFornitore { get; set; }			//Tipo fornitore (CE, SO, TD, RE, AA, EP, TS)
 
-        [FieldFixedLength(16, 6, true)]
+        [FieldFixedLength(22, 16, true)]
         [OrmColumnDefinition("", null, false)]
         public string CodiceFiscalefornitore { get; set; }	//Codice Fiscale Fornitore
 
