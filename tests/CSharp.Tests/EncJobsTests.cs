@@ -133,6 +133,8 @@ namespace CSharp.Tests
             File.Delete(pdf);
             Assert.Contains("SOCIETÀ DI MUTUO SOCCORSO", testo);
             Assert.Contains("80012345678", testo);
+            // IMU due (Quadro C), stored in hundredths of a euro
+            Assert.Contains("12,34", testo);
             // A declaration without Quadri C and D prints too
             Declarations.DB.ExecQry("DELETE FROM QuadroCD WHERE IDFrontespizio=2");
             File.Delete(new PrintManager().GetPdfTempFile(2));

@@ -251,13 +251,13 @@ namespace EncModel.Model
         /// </summary>
         public string IMUDovutaFormatted
         {
-            // "N" adds two decimals and culture grouping without scaling the value, for example
-            // 12345 becomes "12,345.00" under en-US. Null becomes an empty string.
+            // The value is in hundredths of a euro, shown in euro: for example 12345 becomes
+            // "123.45" under en-US. Null becomes an empty string.
             get
             {
                 // The amounts from IMUDovuta through TASIcredito all use "N", so they all show two
                 // decimals.
-                return String.Format("{0:N}", IMUDovuta);
+                return String.Format("{0:N}", IMUDovuta / 100m);
             }
         }
 
