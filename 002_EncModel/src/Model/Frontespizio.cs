@@ -250,10 +250,10 @@ namespace EncModel.Model
 
         /// <summary>
         /// This field has no export definition, so export position 340 is not used. The field
-        /// covers offsets 684 to 699, which overlaps NumeroImmobiliQuadroA starting at 695.
+        /// covers offsets 684 to 694, up to NumeroImmobiliQuadroA starting at 695.
         /// </summary>
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = 684, Length = 16, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 684, Length = 11, SetFillerPredefinito = true)]
         public string CodiceFiscaleSocietaEnteDichiarante { get; set; }
         /// <summary>
         /// Returns at most the first 11 characters, e.g. a 16-character padded value gives its
