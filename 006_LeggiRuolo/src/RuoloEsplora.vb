@@ -314,7 +314,7 @@ Public Class RuoloEsplora
 
         '-- Persone fisiche --
         d_sql = "  SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.Cognome & ' ' & Intestatario.Nome AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,comNas.comune AS ComuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
-        d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
+        d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.AltroRecapitoLetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
         d_sql += " FROM ((Intestatario "
         ' The LEFT JOINs on codice_catastale keep taxpayers whose Belfiore code is missing from
         ' Comuni. For those rows the town columns come back empty.
@@ -351,7 +351,7 @@ Public Class RuoloEsplora
         If filtroRPComune.Trim <> "" Then d_sql += " AND Comuni.comune  LIKE " & DB.fStr("%" & filtroRPComune & "%")
         '
         If filtroRSIndirizzo.Trim <> "" Then d_sql += " AND  AltroRecapitoIndirizzo LIKE " & DB.fStr("%" & filtroRSIndirizzo & "%")
-        If filtroRSCivico.Trim <> "" Then d_sql += " AND IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico)  LIKE " & DB.fStr("%" & filtroRSCivico & "%")
+        If filtroRSCivico.Trim <> "" Then d_sql += " AND IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.AltroRecapitoLetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico)  LIKE " & DB.fStr("%" & filtroRSCivico & "%")
         If filtroRSComune.Trim <> "" Then d_sql += " AND  comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','') LIKE " & DB.fStr("%" & filtroRSComune & "%")
         ' filtroRuolo and filtroProgressivoMinuta are compared as numbers through DB.fNum. The
         ' other text filters go through DB.fStr.
@@ -370,7 +370,7 @@ Public Class RuoloEsplora
         '-- Persone giuridiche --
         d_sql += " UNION "
         d_sql += " SELECT Intestatario.fIDImport,Intestatario.CodicePartita" & d_campi & ",Intestatario.CFIntestatarioRuolo,Intestatario.DenominazioneSocieta AS Denominazione,Intestatario.Sesso,Format(Intestatario.DataNascita,'dd/mm/yyyy') AS DataNascita,'' AS ComuneNascita,Intestatario.Indirizzo,IIF(Intestatario.NumeroCivico IS NULL,'',CStr(Intestatario.NumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.LetteraCivico='','','\' & Intestatario.LetteraCivico) AS Civico, "
-        d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
+        d_sql += "        Intestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.AltroRecapitoLetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita "
         d_sql += " FROM (Intestatario "
         d_sql += "        LEFT JOIN Comuni ON Intestatario.CodiceBelfiore=Comuni.codice_catastale) "
         d_sql += "        LEFT JOIN Comuni comAltroRec ON Intestatario.AltroRecapitoCodiceBelfiore=comAltroRec.codice_catastale "
@@ -399,7 +399,7 @@ Public Class RuoloEsplora
         If filtroRPComune.Trim <> "" Then d_sql += " AND Comuni.comune  LIKE " & DB.fStr("%" & filtroRPComune & "%")
         '
         If filtroRSIndirizzo.Trim <> "" Then d_sql += " AND  AltroRecapitoIndirizzo LIKE " & DB.fStr("%" & filtroRSIndirizzo & "%")
-        If filtroRSCivico.Trim <> "" Then d_sql += " AND IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.LetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico)  LIKE " & DB.fStr("%" & filtroRSCivico & "%")
+        If filtroRSCivico.Trim <> "" Then d_sql += " AND IIF(Intestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Intestatario.AltroRecapitoNumeroCivico)) & IIf(Intestatario.AltroRecapitoLetteraCivico IS NULL OR Intestatario.AltroRecapitoLetteraCivico='','','\' & Intestatario.AltroRecapitoLetteraCivico)  LIKE " & DB.fStr("%" & filtroRSCivico & "%")
         If filtroRSComune.Trim <> "" Then d_sql += " AND  comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','') LIKE " & DB.fStr("%" & filtroRSComune & "%")
         If filtroRuolo.Trim <> "" Then d_sql += " AND Intestatario.fIDImport=" & DB.fNum(filtroRuolo)
         If filtroProgressivoMinuta.Trim <> "" Then d_sql += " AND Intestatario.ProgressivoMinuta=" & DB.fNum(filtroProgressivoMinuta)
@@ -413,9 +413,9 @@ Public Class RuoloEsplora
                 d_sql += " AND (INCROCIOCODFISC='' OR INCROCIOCODFISC IS NULL)"
         End Select
 
-        ' ORDER BY applies to the whole UNION and names the sort column by its position. Inserting
-        ' columns ahead of Denominazione moves the sort key.
-        d_sql += " ORDER BY 4"
+        ' ORDER BY applies to the whole UNION and names the sort column by its alias, which
+        ' stays right when the cross-check columns come ahead of Denominazione.
+        d_sql += " ORDER BY Denominazione"
 
         DB.ExecQry(d_sql, d_tabella)
 
@@ -493,7 +493,7 @@ Public Class RuoloEsplora
         '-- L290 --
         d_sql = "  SELECT fIDImport,IDCointestatario,Cointestatario.CodiceFiscaleDebitore,Cointestatario.Cognome,Cointestatario.Nome,Cointestatario.Sesso,Cointestatario.DataNascita,comNas.comune AS ComuneNascita "
         d_sql += "        ,Cointestatario.Indirizzo,IIF(Cointestatario.NumeroCivico IS NULL,'',CStr(Cointestatario.NumeroCivico)) & IIf(Cointestatario.LetteraCivico IS NULL OR Cointestatario.LetteraCivico='','','\' & Cointestatario.LetteraCivico) AS Civico, "
-        d_sql += "        Cointestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Cointestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Cointestatario.AltroRecapitoNumeroCivico)) & IIf(Cointestatario.LetteraCivico IS NULL OR Cointestatario.AltroRecapitoLetteraCivico='','','\' & Cointestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita"
+        d_sql += "        Cointestatario.CAP,Comuni.comune & IIF(Comuni.provincia IS NOT NULL,' (','') & Comuni.provincia & IIF(Comuni.provincia IS NOT NULL,')','') AS RecapitoComune,Localita,AltroRecapitoIndirizzo,IIF(Cointestatario.AltroRecapitoNumeroCivico IS NULL,'',CStr(Cointestatario.AltroRecapitoNumeroCivico)) & IIf(Cointestatario.AltroRecapitoLetteraCivico IS NULL OR Cointestatario.AltroRecapitoLetteraCivico='','','\' & Cointestatario.AltroRecapitoLetteraCivico) AS AltroRecapitoCivico,AltroRecapitoCAP,comAltroRec.comune & IIF(comAltroRec.provincia IS NOT NULL,' (','') & comAltroRec.provincia & IIF(comAltroRec.provincia IS NOT NULL,')','')  AS AltroRecapitoComune,AltroRecapitoLocalita"
         d_sql += " FROM ((Cointestatario "
         d_sql += "        LEFT JOIN Comuni ON Cointestatario.CodiceBelfiore=Comuni.codice_catastale) "
         d_sql += "        LEFT JOIN Comuni comNas ON Cointestatario.CodiceBelfioreComuneNascita=comNas.codice_catastale) "
