@@ -164,9 +164,9 @@ Public Class InfoField
                 End If
                 If valore <> "" Then
                     month = valore.Substring(2, 2)
-                    day = valore.Substring(4, 2)
-                    year = "20" & valore.Substring(0, 2)
-                    valore = year & "/" & month & "/" & day
+                    day = valore.Substring(0, 2)
+                    year = "20" & valore.Substring(4, 2)
+                    valore = day & "/" & month & "/" & year
                 End If
                 If confronto Then
                     Return DB.fDateCmp(valore)
@@ -174,7 +174,7 @@ Public Class InfoField
                     Return DB.fDate(valore)
                 End If
             Case Tipo.DataAAAAMMGG
-                If valore = "000000" Then
+                If valore = "00000000" Then
                     valore = ""
                 End If
                 ' "20240315" becomes "15/03/2024".
@@ -336,9 +336,9 @@ Public Class InfoField
                 End If
                 If valore <> "" Then
                     month = valore.Substring(2, 2)
-                    day = valore.Substring(4, 2)
-                    year = "20" & valore.Substring(0, 2)
-                    valore = year & "/" & month & "/" & day
+                    day = valore.Substring(0, 2)
+                    year = "20" & valore.Substring(4, 2)
+                    valore = day & "/" & month & "/" & year
                 End If
                 If confronto Then
                     Return DB.fDateCmp(valore)
@@ -346,7 +346,7 @@ Public Class InfoField
                     Return DB.fDate(valore)
                 End If
             Case Tipo.DataAAAAMMGG
-                If valore = "000000" Then
+                If valore = "00000000" Then
                     valore = ""
                 End If
                 If valore <> "" Then
@@ -407,9 +407,10 @@ Public Class InfoField
                 If Me.RimuoviZeroIniziali Then
                     valore = Fn.RimuoviZeroIniziale(valore)
                 End If
-                ' The last two characters become decimals, so "12345" becomes "123.45". There is
-                ' no left padding here as there is in OttieniValoreDB.
+                ' The last two characters become decimals, so "12345" becomes "123.45". A value
+                ' is padded to three characters first, so "5" becomes "0.05"; empty text stays empty.
                 If valore <> "" Then
+                    valore = valore.PadLeft(3, "0"c)
                     valore = valore.Substring(0, valore.Length - 2) + "." + valore.Substring(valore.Length - 2, 2)
                 End If
                 Return DB.fNum(valore)
@@ -487,9 +488,9 @@ Public Class InfoField
                 End If
                 If valore <> "" Then
                     month = valore.Substring(2, 2)
-                    day = valore.Substring(4, 2)
-                    year = "20" & valore.Substring(0, 2)
-                    valore = year & "/" & month & "/" & day
+                    day = valore.Substring(0, 2)
+                    year = "20" & valore.Substring(4, 2)
+                    valore = day & "/" & month & "/" & year
                 End If
                 If confronto Then
                     Return DB.fDateCmp(valore)
@@ -497,7 +498,7 @@ Public Class InfoField
                     Return DB.fDate(valore)
                 End If
             Case Tipo.DataAAAAMMGG
-                If valore = "000000" Then
+                If valore = "00000000" Then
                     valore = ""
                 End If
                 If valore <> "" Then
@@ -564,6 +565,7 @@ Public Class InfoField
                     valore = Fn.RimuoviZeroIniziale(valore)
                 End If
                 If valore <> "" Then
+                    valore = valore.PadLeft(3, "0"c)
                     valore = valore.Substring(0, valore.Length - 2) + "." + valore.Substring(valore.Length - 2, 2)
                 End If
                 Return DB.fNum(valore)

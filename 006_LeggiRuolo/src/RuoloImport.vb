@@ -313,7 +313,7 @@ Public Class RuoloImport
                         ' VALIDAZIONI Campi particolari
                         If NomeTabella = RuoloImport.RECORD_N4_DATI_CONTABILI_TABELLA And Campo.Nome = RuoloImport.RECORD_N4_DATA_ORDINANZA_CAMPO Then
                             If Fn.IsDate(Campo.OttieniValore(Riga), Fn.FormatoData.GGMMAA20) = False And Campo.OttieniValore(Riga).Trim <> "" Then
-                                Exit For
+                                Continue For
                             End If
                         End If
 

@@ -135,14 +135,14 @@ Public Class EsploraTests
         ' CSV: for each holder, by name, its data (A), accounting rows (B), co-holders (C), Tarsu buildings (D).
         Dim righe = File.ReadAllLines(Path.Combine(cartellaDati, "report.CSV"))
         Dim csv = righe.Where(Function(l) l.Contains(";I;"))
-        Assert.Equal({"1;A;I;1;01234567890;ALFA SRL", "1;D;I;1;C1;Negozi e botteghe",
+        Assert.Equal({"1;A;I;1;01234567890;ALFA SRL", "1;B;I;1;2024;TARI 2024 SANZIONE", "1;D;I;1;C1;Negozi e botteghe",
                       "2;A;I;2;RSSMRA80A01H501U;ROSSI MARIO", "2;B;I;2;2023;TARI 2023 ACCONTO", "2;C;I;2;BNCLCU82B41H501X;BIANCHI LUCIA",
                       "2;D;I;2;A2;Abitazioni di tipo civile", "2;D;I;2;C6;Autorimesse"},
                      csv.Select(Function(l) String.Join(";", l.Replace("""", "").Split(";"c).Take(6))))
-        Assert.Contains(";""150"";""123,45"";", csv(3))
+        Assert.Contains(";""150"";""123,45"";", csv(4))
         ' Each building's locality and address stand under their own titles.
         Dim titoli = righe.First(Function(l) l.Contains(";D;D;")).Split(";"c).ToList
-        Dim fabbricato = csv(5).Replace("""", "").Split(";"c)
+        Dim fabbricato = csv(6).Replace("""", "").Split(";"c)
         Assert.Equal("Centro|VIA ROMA 12", fabbricato(titoli.IndexOf("Località")) & "|" & fabbricato(titoli.IndexOf("Indirizzo")))
         ' PDF: the same holders, accounting rows and buildings.
         Dim p = Process.Start(New ProcessStartInfo("pdftotext", """" & Path.Combine(cartellaDati, "report.PDF") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})

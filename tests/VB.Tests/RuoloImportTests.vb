@@ -58,7 +58,7 @@ Public Class RuoloImportTests
                       "Vuoto.txt Impossibile importare il file: tracciato non riconosciuto"}, importati)
         Assert.Equal({"Ruolo.txt File già importato (import 1), impossibile importare"}, Elenco(frm))
         ' L290: each record in its table under import 1; N2 takes the person's or the company's fields, N3 all;
-        ' the N4 DataOrdinanza that is no date ("ISO") ends the record there.
+        ' an N4 DataOrdinanza that is no date ("ISO") is left out, the fields after it kept; one that is (ddmmyy) stored.
         Dim fData = Function(c As String) "Format(" & c & ",'dd/mm/yyyy')"
         Assert.Equal("1|1|12345|15/03/2024|" & Date.Today.ToString("dd/MM/yyyy"), Tabella("SELECT IDTestata,fIDImport,CodiceEnteImpositore," & fData("DataInvioFornitura") & "," & fData("DataImport") & " FROM Testata"))
         Assert.Equal("1|1|1234|1|1|2024|4|0|1|0|N|1|0", Tabella("SELECT * FROM InizioRuolo"))
@@ -67,8 +67,9 @@ Public Class RuoloImportTests
                      Tabella("SELECT IDIntestatario,fIDImport,ProgressivoMinuta,CodicePartita,CFIntestatarioRuolo,CodiceIndirizzo,Indirizzo,NumeroCivico,LetteraCivico,Km,CAP,CodiceBelfiore,Localita,NaturaGiuridica,Cognome,Nome,Sesso," & fData("DataNascita") & ",CodiceBelfioreComuneNascita,DenominazioneSocieta,IndicatorePartitaCointestata FROM Intestatario ORDER BY IDIntestatario"))
         Assert.Equal("1|1|00000000000001|BNCLCU82B41H501X|VIA ROMA|12|100|1|BIANCHI|LUCIA|F|01/02/1982|H501|BIANCHI                 LUCIA               F01021982H501",
                      Tabella("SELECT IDCointestatario,fIDImport,CodicePartita,CodiceFiscaleDebitore,Indirizzo,NumeroCivico,CAP,NaturaGiuridica,Cognome,Nome,Sesso," & fData("DataNascita") & ",CodiceBelfioreComuneNascita,DenominazioneSocieta FROM Cointestatario"))
-        Assert.Equal("1|1|00000000000001|2023|3944|150|123,45|0|01/01/2024|01|TARI 2023 ACCONTO|100000000001AVVISO|1|00000000001|AVVISO|00|000000001AVV|||",
-                     Tabella("SELECT IDDatiContabili,fIDImport,CodicePartita,AnnoRiferimento,CodiceTributo,Imponibile,Imposta,NumeroSemestriCalcoloInteressi," & fData("DataDecorrenzaInteressi") & ",CodiceReparto,InformazioniCartella,InformazioniRuolo,DatiIscrizioneRuolo,NumeroAvviso,DescrizioneTitolo,TipoIscrizione,NumeroOrdinanza,DataOrdinanza,TargaAutomobilistica,DatiMatricola FROM DatiContabili"))
+        Assert.Equal("1|1|00000000000001|2023|3944|150|123,45|0|01/01/2024|01|TARI 2023 ACCONTO|100000000001AVVISO|1|00000000001|AVVISO|00|000000001AVV|||1" &
+                     " / 2|1|00000000000002|2024|3944|100|30|0|01/01/2024|01|TARI 2024 SANZIONE|201000000000123150324AB123CD|2|01000000000|123150324AB123C|01|000000000123|15/03/2024|AB123CD|2",
+                     Tabella("SELECT IDDatiContabili,fIDImport,CodicePartita,AnnoRiferimento,CodiceTributo,Imponibile,Imposta,NumeroSemestriCalcoloInteressi," & fData("DataDecorrenzaInteressi") & ",CodiceReparto,InformazioniCartella,InformazioniRuolo,DatiIscrizioneRuolo,NumeroAvviso,DescrizioneTitolo,TipoIscrizione,NumeroOrdinanza," & fData("DataOrdinanza") & ",TargaAutomobilistica,DatiMatricola FROM DatiContabili ORDER BY IDDatiContabili"))
         Assert.Equal("1|1|1234|1|6|2|1|1|12345", Tabella("SELECT * FROM FineRuolo"))
         Assert.Equal("1|1|12345|8|1|2|1|1|1", Tabella("SELECT * FROM FineFile"))
         ' POSTEL: one PosteDati row per filled line (the blank one skipped), CODFISC without the form's "*" and "#",
@@ -85,6 +86,15 @@ Public Class RuoloImportTests
         Assert.Equal({"L1ç1", "P1ç"}, Tipologiche.OttieniRuoli().Rows.Cast(Of DataRow).Select(Function(r) r("CodiceFlussoRuolo")))
         Dim natura = Tipologiche.OttieniNaturaGiuridica().Rows.Cast(Of DataRow).ToDictionary(Function(r) r("IDNaturaGiuridica").ToString, Function(r) r("DescrizioneNaturaGiuridica"))
         Assert.Equal({"Persone fisiche", "Persone giuridiche"}, Tabella("SELECT NaturaGiuridica FROM Intestatario ORDER BY IDIntestatario").Split({" / "}, StringSplitOptions.None).Select(Function(n) natura(n)))
+    End Sub
+
+    <Fact>
+    Sub CampiConDataAZeroOImportoDiUnaCifra()
+        ' An all-zero yyyymmdd date is no date; a one-digit amount in cents is read by column and by value.
+        Assert.Equal("NULL", New InfoField("Data", InfoField.Tipo.DataAAAAMMGG, 0, 8).OttieniValoreDB("00000000"))
+        Dim importo As New InfoField("Importo", InfoField.Tipo.NumericoIIIIIIIDD, 1)
+        Assert.Equal("0.05", importo.OttieniValorePosizionaleDB("N4|5"))
+        Assert.Equal("0.05", importo.FormattaValoreDB("5"))
     End Sub
 
     <Fact>
