@@ -120,10 +120,9 @@ Public Class RuoloImport
         Dim IDPosteRate As String
 
 
-        IDImport = DB.ProssimoID("IDImport", "PosteImport", DBC, T)
-        Wb = NExcel.Workbook.getWorkbook(pathFile)
-
         Try
+            IDImport = DB.ProssimoID("IDImport", "PosteImport", DBC, T)
+            Wb = NExcel.Workbook.getWorkbook(pathFile)
 
             Dim conta As Integer
             Sql = "  INSERT INTO PosteImport(IDImport,NomeFile,DataImport) "
@@ -228,6 +227,8 @@ Public Class RuoloImport
         Catch ex As Exception
             T.Rollback()
             Throw ex
+        Finally
+            DBC.Close()
         End Try
     End Sub
 
