@@ -120,10 +120,9 @@ Public Class RuoloImport
         Dim IDPosteRate As String
 
 
-        IDImport = DB.ProssimoID("IDImport", "PosteImport", DBC, T)
-        Wb = NExcel.Workbook.getWorkbook(pathFile)
-
         Try
+            IDImport = DB.ProssimoID("IDImport", "PosteImport", DBC, T)
+            Wb = NExcel.Workbook.getWorkbook(pathFile)
 
             Dim conta As Integer
             Sql = "  INSERT INTO PosteImport(IDImport,NomeFile,DataImport) "
@@ -228,6 +227,8 @@ Public Class RuoloImport
         Catch ex As Exception
             T.Rollback()
             Throw ex
+        Finally
+            DBC.Close()
         End Try
     End Sub
 
@@ -313,7 +314,7 @@ Public Class RuoloImport
                         ' VALIDAZIONI Campi particolari
                         If NomeTabella = RuoloImport.RECORD_N4_DATI_CONTABILI_TABELLA And Campo.Nome = RuoloImport.RECORD_N4_DATA_ORDINANZA_CAMPO Then
                             If Fn.IsDate(Campo.OttieniValore(Riga), Fn.FormatoData.GGMMAA20) = False And Campo.OttieniValore(Riga).Trim <> "" Then
-                                Exit For
+                                Continue For
                             End If
                         End If
 
