@@ -206,7 +206,8 @@ Public Class frmEsplora
             'Controlla se l'utente ha richiesto l'interruzione della ricerca
             If ricercaAnnullata Then
                 ' After a cancel, the grid keeps the previous results and the new table is not
-                ' shown.
+                ' shown; selecting a row loads its details again.
+                eventoIndesideratoRicercaIntestatari = False
                 Return
             End If
 
@@ -235,9 +236,9 @@ Public Class frmEsplora
     End Sub
 
     Public Function OttieniTipoRuolo() As String
-        ' The first character of the role value decides the column set of every grid. Everything
-        ' here reads the combo's current value, not the value used for the last search.
-        Return Fn.ComboOttieniValore(cmbFiltroRuolo).ToString().Substring(0, 1)
+        ' The role type of the holders shown decides the column set of every grid: "L" when the
+        ' grid holds the L290 columns, else "P". The role combo may have changed since that search.
+        Return If(grdIntestatari.Columns.Contains("CFIntestatarioRuolo"), "L", "P")
     End Function
 
     ''' <summary>

@@ -111,6 +111,23 @@ Public Class EsploraTests
     End Sub
 
     <Fact>
+    Sub DopoUnaRicercaAnnullataEUnCambioDiRuoloLaRigaSceltaMostraISuoiDettagli()
+        Call New RuoloImport().EseguiImportPostel(Path.Combine(cartella, "Data", "Postel.xls"), "*", "#")
+        Dim frm = Cerca("txtFiltroIntestatarioDenominazione", "")
+        Dim titolari = Trova(Of DataGridView)(frm, "grdIntestatari")
+        titolari.Rows(0).Selected = True
+        ' A second search, cancelled, while the user picks the POSTEL flow in the role filter.
+        Clic(frm, "btnRicercaIntestatari")
+        Trova(Of ComboBox)(frm, "cmbFiltroRuolo").SelectedIndex = 1
+        Clic(frm, "btnAnnullaRicercaFabbricati")
+        Attendi(Function() Trova(frm, "btnRicercaIntestatari").Enabled)
+        ' The two L290 holders stay; choosing the other one shows its co-holders (ROSSI MARIO has one, ALFA SRL none).
+        titolari.Rows(1).Selected = True
+        Assert.Equal(If(titolari.Rows(1).Cells("Denominazione").Value = "ROSSI MARIO", 1, 0), Trova(Of DataGridView)(frm, "grdCointestatari").Rows.Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Sub ReportTuttoInCsvEPdf()
         Using frm As New frmReportConfronto
             frm.Show()
