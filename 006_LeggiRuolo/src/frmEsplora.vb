@@ -907,8 +907,8 @@ Public Class frmEsplora
         End If
 
         ' SettaSincronizzazione checks the connection again and hides both sync labels when it is
-        ' not valid.
-        SettaSincronizzazione(e.Result)
+        ' not valid. A check that failed counts as not synchronised.
+        SettaSincronizzazione(e.Error Is Nothing AndAlso e.Result)
 
         ' The "in progress" label is hidden only after both the connection and sync labels are
         ' updated.

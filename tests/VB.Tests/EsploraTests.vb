@@ -128,6 +128,16 @@ Public Class EsploraTests
     End Sub
 
     <Fact>
+    Sub EsploraConLeggiTarsuIlleggibileSegnaNonSincronizzato()
+        File.WriteAllText(Path.Combine(cartellaDati, "LeggiTarsu.mdb"), "non un database")
+        Using frm As New frmEsplora
+            frm.Show()
+            Attendi(Function() Not Trova(frm, "lblSincronizzazioneControlloInCorso").Visible)
+            Assert.True(Trova(frm, "lblNonSincronizzato").Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Sub ReportTuttoInCsvEPdf()
         Using frm As New frmReportConfronto
             frm.Show()
