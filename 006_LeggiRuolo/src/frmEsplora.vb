@@ -28,7 +28,7 @@ Public Class frmEsplora
 
         own.Activate()
         own.BringToFront()
-        MyBase.ShowDialog(own)
+        Return MyBase.ShowDialog(own)
 
     End Function
 
@@ -95,7 +95,7 @@ Public Class frmEsplora
             ' The role combo value packs three fields: the first character is the role type, and
             ' the rest splits on "ç" into year and number. For example, "L2010ç3" gives tipo "L",
             ' anno "2010" and numero "3". A value without "ç" makes index 1 throw, and the Catch
-            ' below reports it.
+            ' below reports it and ends the search state set above.
             Dim tipoRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(0, 1)
             Dim annoRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(0).ToString
             Dim numeroRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(1).ToString
@@ -125,6 +125,9 @@ Public Class frmEsplora
             )
 
         Catch ex As Exception
+            ricercaCorso = False
+            eventoIndesideratoRicercaIntestatari = False
+            CaricamentoNascondi()
             MessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
