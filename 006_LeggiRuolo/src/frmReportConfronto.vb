@@ -113,8 +113,8 @@ Public Class frmReportConfronto
     End Sub
 
     ''' <summary>
-    ''' Runs on the UI thread after the export returns, whether it finished or was cancelled. Both
-    ''' paths are cleared, so every export needs a new Save As choice.
+    ''' Runs on the UI thread after the export returns, whether it finished, was cancelled or failed.
+    ''' Both paths are cleared, so every export needs a new Save As choice.
     ''' </summary>
     Private Sub bckPreparaReport_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bckPreparaReport.RunWorkerCompleted
 
@@ -137,6 +137,10 @@ Public Class frmReportConfronto
         If annullaExport Then
             MessageBox.Show("Esportazione annullata", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             annullaExport = False
+        End If
+
+        If e.Error IsNot Nothing Then
+            MessageBox.Show("Esportazione non riuscita: " & e.Error.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 

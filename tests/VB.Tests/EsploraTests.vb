@@ -138,6 +138,22 @@ Public Class EsploraTests
     End Sub
 
     <Fact>
+    Sub ReportSuUnFileCheNonSiPuoCreareMostraLErrore()
+        Using frm As New frmReportConfronto
+            frm.Show()
+            Trova(Of ComboBox)(frm, "cmbFiltroDati").SelectedIndex = frmReportConfronto.TipoExport.Tutto
+            ' The chosen name is a folder's.
+            Trova(frm, "txtNomeFileCSV").Text = cartellaDati
+            Dim esporta = Trova(Of Button)(frm, "btnFileCSV")
+            Rispondendo(DialogResult.OK, Sub()
+                                             esporta.PerformClick()
+                                             Attendi(Function() esporta.Visible)
+                                         End Sub)
+        End Using
+        Assert.Equal("Errore", aperte.Single.Text)
+    End Sub
+
+    <Fact>
     Sub ReportTuttoInCsvEPdf()
         Using frm As New frmReportConfronto
             frm.Show()
