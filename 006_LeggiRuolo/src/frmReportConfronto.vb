@@ -1193,12 +1193,10 @@ Public Class frmReportConfronto
                 numeroCaratteri = 0
                 numeroFile = numeroFile + 1
                 sb.Close()
-                ' The new name is txtNomeFileCSV.Text with "_" and the file number inserted before
-                ' its last four characters. For example, "C:\out\rep.csv" becomes
-                ' "C:\out\rep_2.csv" for the second file. This needs a four-character extension
-                ' such as ".csv". It also needs the text box to keep its value; only
-                ' RunWorkerCompleted clears it.
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
+                ' The new name is nomeFile with "_" and the file number inserted before its last
+                ' four characters. For example, "C:\out\rep.csv" becomes "C:\out\rep_2.csv" for the
+                ' second file. This needs a four-character extension such as ".csv".
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
             End If
         Next
 
@@ -1428,7 +1426,7 @@ Public Class frmReportConfronto
                 sb.Close()
                 ' The split name is built as in CsvTarsuPostel: "rep.csv" becomes "rep_2.csv" for
                 ' the second file.
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
             End If
         Next
 
@@ -1758,9 +1756,9 @@ Public Class frmReportConfronto
                 numeroCaratteri = 0
                 contatorePagina = contatorePagina + 1
                 sb.Close()
-                ' The split name is built from txtNomeFileCSV.Text with "_" and contatorePagina
+                ' The split name is built from nomeFile with "_" and contatorePagina
                 ' before the last four characters, so "rep.csv" becomes "rep_2.csv".
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
             End If
 
         Next
@@ -2173,9 +2171,9 @@ Public Class frmReportConfronto
                 numeroCaratteri = 0
                 contatorePagina = contatorePagina + 1
                 sb.Close()
-                ' The split name is built from txtNomeFileCSV.Text with "_" and contatorePagina
+                ' The split name is built from nomeFile with "_" and contatorePagina
                 ' before the last four characters, so "rep.csv" becomes "rep_2.csv".
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
             End If
 
         Next
