@@ -30,7 +30,7 @@ Public Class frmReportConfronto
     Public Function OttieniTipoRuolo() As String
 
         ' Returns the first character of the selected value. PreparaReport acts only on "L" and
-        ' "P". An empty value makes Substring throw.
+        ' "P". An empty value makes Substring throw; ControllaScelta refuses it first.
         Return Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(0, 1)
 
     End Function
@@ -148,6 +148,10 @@ Public Class frmReportConfronto
         ' Index 0 is the blank item and -1 means nothing is selected; both are refused.
         If cmbFiltroDati.SelectedIndex < 1 Then
             MessageBox.Show("Selezionare i dati da esportare", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
+        ElseIf Fn.ComboOttieniValore(cmbFiltroRuolo) = "" Then
+            ' With no flow imported the role list is empty.
+            MessageBox.Show("Filtro ruolo è un campo obbligatorio", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return False
         ElseIf txtNomeFileCSV.Text.Trim = "" And produciPdf = False Then
             MessageBox.Show("Selezionare il nome da dare al file CSV", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -5,7 +5,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Leggi Ruolo from the code after the licence check (Programma.Prepara) on a copy of the database
-''' made by the build: login, Logout, close, commands from Comandi.dat, version updates.
+''' made by the build: login, Logout, close, commands from Comandi.dat, the report with no flow, version updates.
 ''' </summary>
 <Collection("Licenza")>
 Public Class LeggiRuoloTests
@@ -109,6 +109,16 @@ Public Class LeggiRuoloTests
         Finally
             File.Delete(comandi)
         End Try
+    End Sub
+
+    <Fact>
+    Sub ReportDiConfrontoSenzaFlussiChiedeIlRuolo()
+        Using frm As New frmReportConfronto
+            frm.Show()
+            Trova(Of ComboBox)(frm, "cmbFiltroDati").SelectedIndex = frmReportConfronto.TipoExport.Tutto
+            Trova(frm, "txtNomeFileCSV").Text = Path.Combine(cartellaDati, "report.CSV")
+            Assert.Equal("Attenzione", Rispondendo(DialogResult.OK, Sub() Clic(frm, "btnFileCSV")).Single.Text)
+        End Using
     End Sub
 
     <Fact>
