@@ -28,7 +28,7 @@ Public Class frmEsplora
 
         own.Activate()
         own.BringToFront()
-        MyBase.ShowDialog(own)
+        Return MyBase.ShowDialog(own)
 
     End Function
 
@@ -95,7 +95,7 @@ Public Class frmEsplora
             ' The role combo value packs three fields: the first character is the role type, and
             ' the rest splits on "ç" into year and number. For example, "L2010ç3" gives tipo "L",
             ' anno "2010" and numero "3". A value without "ç" makes index 1 throw, and the Catch
-            ' below reports it.
+            ' below reports it and ends the search state set above.
             Dim tipoRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(0, 1)
             Dim annoRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(0).ToString
             Dim numeroRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(1).ToString
@@ -125,6 +125,9 @@ Public Class frmEsplora
             )
 
         Catch ex As Exception
+            ricercaCorso = False
+            eventoIndesideratoRicercaIntestatari = False
+            CaricamentoNascondi()
             MessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -206,7 +209,8 @@ Public Class frmEsplora
             'Controlla se l'utente ha richiesto l'interruzione della ricerca
             If ricercaAnnullata Then
                 ' After a cancel, the grid keeps the previous results and the new table is not
-                ' shown.
+                ' shown; selecting a row loads its details again.
+                eventoIndesideratoRicercaIntestatari = False
                 Return
             End If
 
@@ -235,9 +239,9 @@ Public Class frmEsplora
     End Sub
 
     Public Function OttieniTipoRuolo() As String
-        ' The first character of the role value decides the column set of every grid. Everything
-        ' here reads the combo's current value, not the value used for the last search.
-        Return Fn.ComboOttieniValore(cmbFiltroRuolo).ToString().Substring(0, 1)
+        ' The role type of the holders shown decides the column set of every grid: "L" when the
+        ' grid holds the L290 columns, else "P". The role combo may have changed since that search.
+        Return If(grdIntestatari.Columns.Contains("CFIntestatarioRuolo"), "L", "P")
     End Function
 
     ''' <summary>
@@ -906,8 +910,8 @@ Public Class frmEsplora
         End If
 
         ' SettaSincronizzazione checks the connection again and hides both sync labels when it is
-        ' not valid.
-        SettaSincronizzazione(e.Result)
+        ' not valid. A check that failed counts as not synchronised.
+        SettaSincronizzazione(e.Error Is Nothing AndAlso e.Result)
 
         ' The "in progress" label is hidden only after both the connection and sync labels are
         ' updated.

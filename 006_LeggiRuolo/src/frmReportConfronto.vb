@@ -30,7 +30,7 @@ Public Class frmReportConfronto
     Public Function OttieniTipoRuolo() As String
 
         ' Returns the first character of the selected value. PreparaReport acts only on "L" and
-        ' "P". An empty value makes Substring throw.
+        ' "P". An empty value makes Substring throw; ControllaScelta refuses it first.
         Return Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(0, 1)
 
     End Function
@@ -113,8 +113,8 @@ Public Class frmReportConfronto
     End Sub
 
     ''' <summary>
-    ''' Runs on the UI thread after the export returns, whether it finished or was cancelled. Both
-    ''' paths are cleared, so every export needs a new Save As choice.
+    ''' Runs on the UI thread after the export returns, whether it finished, was cancelled or failed.
+    ''' Both paths are cleared, so every export needs a new Save As choice.
     ''' </summary>
     Private Sub bckPreparaReport_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bckPreparaReport.RunWorkerCompleted
 
@@ -138,12 +138,20 @@ Public Class frmReportConfronto
             MessageBox.Show("Esportazione annullata", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             annullaExport = False
         End If
+
+        If e.Error IsNot Nothing Then
+            MessageBox.Show("Esportazione non riuscita: " & e.Error.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
     End Sub
 
     Function ControllaScelta() As Boolean
         ' Index 0 is the blank item and -1 means nothing is selected; both are refused.
         If cmbFiltroDati.SelectedIndex < 1 Then
             MessageBox.Show("Selezionare i dati da esportare", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
+        ElseIf Fn.ComboOttieniValore(cmbFiltroRuolo) = "" Then
+            ' With no flow imported the role list is empty.
+            MessageBox.Show("Filtro ruolo è un campo obbligatorio", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return False
         ElseIf txtNomeFileCSV.Text.Trim = "" And produciPdf = False Then
             MessageBox.Show("Selezionare il nome da dare al file CSV", "Attenzione", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1189,12 +1197,10 @@ Public Class frmReportConfronto
                 numeroCaratteri = 0
                 numeroFile = numeroFile + 1
                 sb.Close()
-                ' The new name is txtNomeFileCSV.Text with "_" and the file number inserted before
-                ' its last four characters. For example, "C:\out\rep.csv" becomes
-                ' "C:\out\rep_2.csv" for the second file. This needs a four-character extension
-                ' such as ".csv". It also needs the text box to keep its value; only
-                ' RunWorkerCompleted clears it.
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
+                ' The new name is nomeFile with "_" and the file number inserted before its last
+                ' four characters. For example, "C:\out\rep.csv" becomes "C:\out\rep_2.csv" for the
+                ' second file. This needs a four-character extension such as ".csv".
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
             End If
         Next
 
@@ -1424,7 +1430,7 @@ Public Class frmReportConfronto
                 sb.Close()
                 ' The split name is built as in CsvTarsuPostel: "rep.csv" becomes "rep_2.csv" for
                 ' the second file.
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & numeroFile), False, System.Text.Encoding.UTF8)
             End If
         Next
 
@@ -1754,9 +1760,9 @@ Public Class frmReportConfronto
                 numeroCaratteri = 0
                 contatorePagina = contatorePagina + 1
                 sb.Close()
-                ' The split name is built from txtNomeFileCSV.Text with "_" and contatorePagina
+                ' The split name is built from nomeFile with "_" and contatorePagina
                 ' before the last four characters, so "rep.csv" becomes "rep_2.csv".
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
             End If
 
         Next
@@ -2169,9 +2175,9 @@ Public Class frmReportConfronto
                 numeroCaratteri = 0
                 contatorePagina = contatorePagina + 1
                 sb.Close()
-                ' The split name is built from txtNomeFileCSV.Text with "_" and contatorePagina
+                ' The split name is built from nomeFile with "_" and contatorePagina
                 ' before the last four characters, so "rep.csv" becomes "rep_2.csv".
-                sb = New StreamWriter(txtNomeFileCSV.Text.Insert(txtNomeFileCSV.Text.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
+                sb = New StreamWriter(nomeFile.Insert(nomeFile.Length - 4, "_" & contatorePagina), False, System.Text.Encoding.UTF8)
             End If
 
         Next

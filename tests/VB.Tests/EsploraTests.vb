@@ -119,6 +119,49 @@ Public Class EsploraTests
     End Sub
 
     <Fact>
+    Sub DopoUnaRicercaAnnullataEUnCambioDiRuoloLaRigaSceltaMostraISuoiDettagli()
+        Call New RuoloImport().EseguiImportPostel(Path.Combine(cartella, "Data", "Postel.xls"), "*", "#")
+        Dim frm = Cerca("txtFiltroIntestatarioDenominazione", "")
+        Dim titolari = Trova(Of DataGridView)(frm, "grdIntestatari")
+        titolari.Rows(0).Selected = True
+        ' A second search, cancelled, while the user picks the POSTEL flow in the role filter.
+        Clic(frm, "btnRicercaIntestatari")
+        Trova(Of ComboBox)(frm, "cmbFiltroRuolo").SelectedIndex = 1
+        Clic(frm, "btnAnnullaRicercaFabbricati")
+        Attendi(Function() Trova(frm, "btnRicercaIntestatari").Enabled)
+        ' The two L290 holders stay; choosing the other one shows its co-holders (ROSSI MARIO has one, ALFA SRL none).
+        titolari.Rows(1).Selected = True
+        Assert.Equal(If(titolari.Rows(1).Cells("Denominazione").Value = "ROSSI MARIO", 1, 0), Trova(Of DataGridView)(frm, "grdCointestatari").Rows.Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Sub EsploraConLeggiTarsuIlleggibileSegnaNonSincronizzato()
+        File.WriteAllText(Path.Combine(cartellaDati, "LeggiTarsu.mdb"), "non un database")
+        Using frm As New frmEsplora
+            frm.Show()
+            Attendi(Function() Not Trova(frm, "lblSincronizzazioneControlloInCorso").Visible)
+            Assert.True(Trova(frm, "lblNonSincronizzato").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub ReportSuUnFileCheNonSiPuoCreareMostraLErrore()
+        Using frm As New frmReportConfronto
+            frm.Show()
+            Trova(Of ComboBox)(frm, "cmbFiltroDati").SelectedIndex = frmReportConfronto.TipoExport.Tutto
+            ' The chosen name is a folder's.
+            Trova(frm, "txtNomeFileCSV").Text = cartellaDati
+            Dim esporta = Trova(Of Button)(frm, "btnFileCSV")
+            Rispondendo(DialogResult.OK, Sub()
+                                             esporta.PerformClick()
+                                             Attendi(Function() esporta.Visible)
+                                         End Sub)
+        End Using
+        Assert.Equal("Errore", aperte.Single.Text)
+    End Sub
+
+    <Fact>
     Sub ReportTuttoInCsvEPdf()
         Using frm As New frmReportConfronto
             frm.Show()
