@@ -129,9 +129,9 @@ Public Class EsploraTests
         Trova(Of ComboBox)(frm, "cmbFiltroRuolo").SelectedIndex = 1
         Clic(frm, "btnAnnullaRicercaFabbricati")
         Attendi(Function() Trova(frm, "btnRicercaIntestatari").Enabled)
-        ' The two L290 holders stay; choosing the other one shows its co-holders (ROSSI MARIO has one, ALFA SRL none).
+        ' The two L290 holders stay; choosing the other one, ROSSI MARIO, shows his co-holder.
         titolari.Rows(1).Selected = True
-        Assert.Equal(If(titolari.Rows(1).Cells("Denominazione").Value = "ROSSI MARIO", 1, 0), Trova(Of DataGridView)(frm, "grdCointestatari").Rows.Count)
+        Assert.Equal(1, Trova(Of DataGridView)(frm, "grdCointestatari").Rows.Count)
         frm.Close()
     End Sub
 
