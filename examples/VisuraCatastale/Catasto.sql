@@ -1,5 +1,5 @@
 -- Cadastral database (the Access stand-in's SQLite form, see stubs/AccessOdbc) with the tables the queries of
--- 005_AccertaTuData/src/Catasto/Catasto.cs read, and a small sample: one municipality, one import and one
+-- AccertaTuData/Catasto/Catasto.cs read, and a small sample: one municipality, one import and one
 -- building with two owners. Text compares case-insensitively as in Access; dates are ISO text.
 CREATE TABLE GDT_Comuni (codice_catastale VARCHAR(4) COLLATE NOCASE PRIMARY KEY, comune VARCHAR(255) COLLATE NOCASE,
     provincia VARCHAR(2) COLLATE NOCASE);
