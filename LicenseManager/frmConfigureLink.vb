@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 
 Public Class frmConfigureLink
-    Private Sub frmConfigureConnection_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmConfigureLink_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         InitialazeLink()
     End Sub
 
