@@ -19,16 +19,16 @@ Public Class frmConfigureConnection
     ''' The repeater reuses item controls, so every row control must be set here on each draw.
     ''' </summary>
     Private Sub repConnection_DrawItem(sender As Object, e As Microsoft.VisualBasic.PowerPacks.DataRepeaterItemEventArgs) Handles repConnection.DrawItem
-        Dim Connection = DirectCast(repConnection.DataSource(e.DataRepeaterItem.ItemIndex), ProductInfo)
+        Dim product = DirectCast(repConnection.DataSource(e.DataRepeaterItem.ItemIndex), ProductInfo)
 
         'Leggo le impostazioni di connessione
-        e.DataRepeaterItem.Controls("txtDatabasePath").Text = ProductConnection.GetProductConnection(DirectCast(Connection.ProductID, ProductInfo.ProductType))
+        e.DataRepeaterItem.Controls("txtDatabasePath").Text = ProductConnection.GetProductConnection(DirectCast(product.ProductID, ProductInfo.ProductType))
 
-        e.DataRepeaterItem.Controls("lblConnesso").Visible = ProductConnection.ProductConnectionIsValid(DirectCast(Connection.ProductID, ProductInfo.ProductType))
+        e.DataRepeaterItem.Controls("lblConnesso").Visible = ProductConnection.ProductConnectionIsValid(DirectCast(product.ProductID, ProductInfo.ProductType))
         e.DataRepeaterItem.Controls("lblNonConnesso").Visible = Not e.DataRepeaterItem.Controls("lblConnesso").Visible
 
         ' ImagePath is relative to the folder of the entry assembly.
-        DirectCast(e.DataRepeaterItem.Controls("pbxProductIcon"), PictureBox).BackgroundImage = System.Drawing.Image.FromFile((IO.Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location) & "\" & Connection.ImagePath).Replace("\"c, IO.Path.DirectorySeparatorChar))
+        DirectCast(e.DataRepeaterItem.Controls("pbxProductIcon"), PictureBox).BackgroundImage = System.Drawing.Image.FromFile((IO.Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location) & "\" & product.ImagePath).Replace("\"c, IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub btnSfoglia_Click(sender As Object, e As EventArgs) Handles btnSfoglia.Click
