@@ -132,10 +132,10 @@ Public Class frmConfigurazione
     Private Sub btnFine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFine.Click
         Try
             If Me.rdbClient.Checked = True Then
-                ProductConfiguration.Current.SaveConfiguration("NomeDatabase", Me.txtPathDatabase.Text)
+                ProductConfiguration.Current.SaveConfiguration(ProductConfiguration.CONF_NAME_NOME_DATABASE, Me.txtPathDatabase.Text)
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
             ElseIf Me.rdbServer.Checked = True Then
-                ProductConfiguration.Current.SaveConfiguration("NomeDatabase", GetLocalPathDatabase())
+                ProductConfiguration.Current.SaveConfiguration(ProductConfiguration.CONF_NAME_NOME_DATABASE, GetLocalPathDatabase())
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
             End If
         Catch ex As Exception
@@ -155,13 +155,13 @@ Public Class frmConfigurazione
     Public Function GetLocalPathDatabase() As String
         ' The database beside the executable is preferred. The AppData path is returned without
         ' checking that it exists.
-        Dim str As String = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly().Location), License.CurrentProductInfo.ProductDB)
-        If Not File.Exists(str) Then str = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), License.CurrentProductInfo.AppDataDBPath, License.CurrentProductInfo.ProductDB)
-        Return str
+        Dim dbPath As String = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly().Location), License.CurrentProductInfo.ProductDB)
+        If Not File.Exists(dbPath) Then dbPath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), License.CurrentProductInfo.AppDataDBPath, License.CurrentProductInfo.ProductDB)
+        Return dbPath
     End Function
 
     Private Sub lnkIstruzioni_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkIstruzioni.LinkClicked
         ' Opened by the desktop (xdg-open), which takes the path with the platform's separator.
-        Process.Start("xdg-open", """" & Path.Combine(Fn.ExePath(), "Documents\ManualeInstallazioneConfigurazione.pdf").Replace("\"c, Path.DirectorySeparatorChar) & """")
+        Process.Start("xdg-open", """" & Path.Combine(Fn.ExePath(), ProductConfiguration.ISTRUZIONI_CLIENT_SERVER).Replace("\"c, Path.DirectorySeparatorChar) & """")
     End Sub
 End Class
