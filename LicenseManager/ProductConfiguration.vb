@@ -194,7 +194,7 @@ Public NotInheritable Class ProductConfiguration
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(License.CurrentProductInfo.PathConfig)
 
         Dim nomeDb As Object = Nothing
-        If Key IsNot Nothing Then
+        If key IsNot Nothing Then
             nomeDb = key.GetValue(CONF_NAME_NOME_DATABASE)
             key.Close()
         End If
