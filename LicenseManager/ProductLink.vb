@@ -49,7 +49,6 @@ Public Class ProductLink
         Try
             'Leggi tutti i tipi diversi da licenza corrente
             Dim altriProdotti = ProductSettings.Current.ProductList.Where(Function(x) x.ProductID <> License.CurrentProductInfo.ProductID).ToList
-            Dim idCorrente = License.CurrentProductInfo.ProductID
             'rispondi true se uno è in esecuzione
             Return altriProdotti.Any(Function(x) IsRunning(x.ProductID))
         Catch ex As Exception
