@@ -15,7 +15,7 @@ namespace EncModel.Model
     /// </summary>
     [OrmTableDefinition("")]
     [FixedLengthRecord]
-    [RecordType(TipoRecord = "B", Id = (int)1898)]
+    [RecordType(TipoRecord = "B", Id = 1898)]
     public class Frontespizio:OrmTable
     {
         /// <summary>
@@ -48,16 +48,16 @@ namespace EncModel.Model
 
         #region campi fissi
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)0, Length=(int)1, SetFillerPredefinito=true)]
+        [FieldFixedLength(StartPos = 0, Length=1, SetFillerPredefinito=true)]
         public string TipoRecord { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)1, Length=(int)16, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 1, Length=16, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 10, Column="CodiceFiscaleSoggettoDichiarante")]
         public string CodiceFiscaleSoggettoDichiarante { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)17, Length=(int)16, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 17, Length=16, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 20, Column = "ProgressivoModulo")]
         public long? ProgressivoModulo { get; set; }
 
@@ -80,17 +80,17 @@ namespace EncModel.Model
         public long? PeriodoImposta { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos=(int)97, Length=(int)4, SetFillerPredefinito=true)]
+        [FieldFixedLength(StartPos=97, Length=4, SetFillerPredefinito=true)]
         [ExportDefinition(Position = 50, Column = "CodiceCatastaleComune")]
         public string CodiceCatastaleComune { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)101, Length = (int)50, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 101, Length = 50, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 60, Column = "DenominazioneComune")]
         public string DenominazioneComune { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)151, Length = (int)60, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 151, Length = 60, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 70, Column = "Denominazione")]
         public string Denominazione { get; set; }
 
@@ -103,52 +103,52 @@ namespace EncModel.Model
         public string CodiceFiscale { get; set; }
         
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)227, Length = (int)4, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 227, Length = 4, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 90, Column = "TelefonoPrefisso")]
         public string TelefonoPrefisso { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)231, Length = (int)8, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 231, Length = 8, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 100, Column = "TelefonoNumero")]
         public string TelefonoNumero { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)239, Length = (int)50, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 239, Length = 50, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 110, Column = "IndirizzoPostaElettronica")]
         public string IndirizzoPostaElettronica { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)289, Length = (int)35, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 289, Length = 35, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 120, Column = "IndirizzoDomicilioFiscale")]
         public string IndirizzoDomicilioFiscale { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)324, Length = (int)5, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 324, Length = 5, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 130, Column = "CivicoDomicilioFiscale")]
         public string CivicoDomicilioFiscale { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)329, Length = (int)5, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 329, Length = 5, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 140, Column = "ScalaDomicilioFiscale")]
         public string ScalaDomicilioFiscale { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)334, Length = (int)5, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 334, Length = 5, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 150, Column = "PianoDomicilioFiscale")]
         public string PianoDomicilioFiscale { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)339, Length = (int)5, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 339, Length = 5, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 160, Column = "InternoDomicilioFiscale")]
         public string InternoDomicilioFiscale { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)344, Length = (int)5, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 344, Length = 5, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 170, Column = "CAPDomicilioFiscale")]
         public string CAPDomicilioFiscale { get; set; }
 
         [OrmColumnDefinition("")]
-        [FieldFixedLength(StartPos = (int)349, Length = (int)100, SetFillerPredefinito = true)]
+        [FieldFixedLength(StartPos = 349, Length = 100, SetFillerPredefinito = true)]
         [ExportDefinition(Position = 180, Column = "ComuneDomicilioFiscale")]
         public string ComuneDomicilioFiscale { get; set; }
 
