@@ -45,8 +45,8 @@ namespace EncModel.Services
 
             string pageBackgroundPath = Path.Combine(SharedHelpers.ExePath(), @"Print\Layout\");
 
-            Model.Frontespizio obj = new Model.Frontespizio(Declarations.DB);
-            obj.GetFromDatabase(new Model.Frontespizio() { IDFrontespizio = IDFrontespizio }, true);
+            Model.Frontespizio front = new Model.Frontespizio(Declarations.DB);
+            front.GetFromDatabase(new Model.Frontespizio() { IDFrontespizio = IDFrontespizio }, true);
 
 
             PdfContentByte cb;
@@ -58,25 +58,25 @@ namespace EncModel.Services
             cb = writer.DirectContent;
 
             AddModelPage(doc, pageBackgroundPath + @"1.jpg");
-            PrintFields(1, obj, 0, cb);
+            PrintFields(1, front, 0, cb);
 
             #region QuadroA
 
             //Quadro A
-            int AiNumberOfPages;
-            for (int i = 0; i < obj.QuadriA.Count; i++)
+            int AiPositionOnPage;
+            for (int i = 0; i < front.QuadriA.Count; i++)
             {
-                AiNumberOfPages = i % 3;
+                AiPositionOnPage = i % 3;
 
-                if (((AiNumberOfPages % 3) == 0))
+                if (((AiPositionOnPage % 3) == 0))
                 {
                     AddModelPage(doc, pageBackgroundPath + @"2.jpg");
                 }
 
-                PrintFields(2, obj.QuadriA[i], AiNumberOfPages, cb);
+                PrintFields(2, front.QuadriA[i], AiPositionOnPage, cb);
             }
             //per stampare le pagine anche se non ci sono dati nel Quadro A
-            if (obj.QuadriA.Count == 0)
+            if (front.QuadriA.Count == 0)
             {
                 AddModelPage(doc, pageBackgroundPath + @"2.jpg");
             }
@@ -84,15 +84,15 @@ namespace EncModel.Services
 
             #region QuadroB
 
-            for (int i = 0; i < obj.QuadriB.Count; i++)
+            for (int i = 0; i < front.QuadriB.Count; i++)
             {
                 AddModelPage(doc, pageBackgroundPath + @"3.jpg");
-                PrintFields(3, obj.QuadriB[i], 0, cb);
+                PrintFields(3, front.QuadriB[i], 0, cb);
                 AddModelPage(doc, pageBackgroundPath + @"4.jpg");
-                PrintFields(4, obj.QuadriB[i], 0, cb);
+                PrintFields(4, front.QuadriB[i], 0, cb);
             }
             //per stampare le pagine anche se non ci sono dati nel Quadro B
-            if (obj.QuadriB.Count == 0)
+            if (front.QuadriB.Count == 0)
             {
                 AddModelPage(doc, pageBackgroundPath + @"3.jpg");
                 AddModelPage(doc, pageBackgroundPath + @"4.jpg");
@@ -102,9 +102,9 @@ namespace EncModel.Services
             #region QuadroC
 
             AddModelPage(doc, pageBackgroundPath + @"5.jpg");
-            if (obj.QuadriCD.Count > 0)
+            if (front.QuadriCD.Count > 0)
             {
-                PrintFields(5, obj.QuadriCD[0], 0, cb);
+                PrintFields(5, front.QuadriCD[0], 0, cb);
             }
 
             #endregion
