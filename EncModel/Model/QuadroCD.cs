@@ -8,8 +8,8 @@ using DataExporter.Engine;
 namespace EncModel.Model
 {
     /// <summary>
-    /// The type is declared without a summary. Incoming lines are selected by "E" at offset 0 with
-    /// length 1, but the rows are exported under the type "C".
+    /// Incoming lines are selected by "E" at offset 0 with length 1, but the rows are exported
+    /// under the type "C".
     /// </summary>
     [FixedLengthRecord]
     [RecordType(0, 1, "E", 1898)]
