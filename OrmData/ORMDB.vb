@@ -499,9 +499,7 @@ Public Class OrmDb
             Case SqlDialect.Access
                 Dim sqlcommand As New System.Data.Odbc.OdbcCommand(sql, connessioneUtilizzare)
                 sqlcommand.Transaction = transazioneUtilizzare
-                Dim dr As System.Data.Odbc.OdbcDataReader = Nothing
-                dr = sqlcommand.ExecuteReader()
-                Return dr
+                Return sqlcommand.ExecuteReader()
             Case SqlDialect.Mysql
                 Throw New NotImplementedException
             Case SqlDialect.Oracle
@@ -509,8 +507,7 @@ Public Class OrmDb
             Case SqlDialect.SQLServer
                 Dim SqlCommand As New SqlClient.SqlCommand(sql, connessioneUtilizzare)
                 SqlCommand.Transaction = transazioneUtilizzare
-                Dim dr As SqlClient.SqlDataReader = SqlCommand.ExecuteReader()
-                Return dr
+                Return SqlCommand.ExecuteReader()
             Case SqlDialect.SqlCE
                 Dim SqlCommand As New SqlServerCe.SqlCeCommand(sql, connessioneUtilizzare)
                 SqlCommand.Transaction = transazioneUtilizzare
