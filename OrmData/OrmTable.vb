@@ -199,9 +199,7 @@ Public MustInherit Class OrmTable
             'SE IL CAMPO E' UNA CHIAVE PRIMARIA E IL SUO VALORE NON E' STATO SPECIFICATO OTTENGO IL VALORE DEL PROSSIMO ID SUL DB
             'SE IL CAMPO E' UNA CHIAVE PRIMARIA ED ESISTE GIA' IN TABELLA INVECE NON E' POSSIBILE FARE IL NUOVO INSERIMENTO
             If fieldAttribute.PrimaryKey AndAlso val Is Nothing Then
-                Dim f = CType(fieldAttribute, OrmColumnDefinitionAttribute)
-
-                val = GetNextPrimaryKey(f, classAttribute, propObj)
+                val = GetNextPrimaryKey(CType(fieldAttribute, OrmColumnDefinitionAttribute), classAttribute, propObj)
                 SetPropertyValue(Me, propObj, val)
             End If
 
