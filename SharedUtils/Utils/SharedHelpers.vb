@@ -97,7 +97,7 @@ Public Class SharedHelpers
    Public Shared Function isDouble(valore As String) As Boolean
       Try
          If valore.ToString().Contains("€") Then
-            ' Only whether the parse succeeds is returned. This rewrite turns '€ 1.234,50' into '
+            ' Only whether the parse succeeds is returned. These replacements turn '€ 1.234,50' into '
             ' 1234.50' before parsing with the current culture.
             valore = valore.Replace("€", "").Replace(".", "").Replace(",", ".")
          End If
@@ -517,10 +517,10 @@ Public Class SharedHelpers
       Return Format(cnDouble(importo), "#########0.#0")
    End Function
 
-   Public Shared Sub MenuStripDisabilitaSeSottomenuVuoti(obj As ToolStripItemCollection)
+   Public Shared Sub MenuStripDisabilitaSeSottomenuVuoti(items As ToolStripItemCollection)
       ' Every item must be a ToolStripMenuItem. Any other item type, such as a separator, throws
       ' InvalidCastException.
-      For Each item As ToolStripMenuItem In obj
+      For Each item As ToolStripMenuItem In items
          If item.DropDownItems.Count > 0 Then
             ' Children are processed first, so a submenu hidden by this pass also counts as
             ' unavailable for its parent. Items are only hidden here, never made available again.
