@@ -60,25 +60,25 @@ Public Class RuoloImport
         SQL &= "        INNER JOIN FineFile ON Testata.fIDImport=FineFile.fIDImport "
         SQL &= " WHERE 1=1 "
 
-        Dim VV As String
+        Dim valoreDB As String
         For Each Campo As InfoField In Me.Tracciato_RECORD_N0_TESTATA
-            VV = Campo.OttieniValoreDB(recordN0_Testata, True)
-            SQL &= " AND Testata." & Campo.Nome & IIf(VV = "NULL", " IS ", "=") & VV
+            valoreDB = Campo.OttieniValoreDB(recordN0_Testata, True)
+            SQL &= " AND Testata." & Campo.Nome & IIf(valoreDB = "NULL", " IS ", "=") & valoreDB
         Next
 
         For Each Campo As InfoField In Me.Tracciato_RECORD_N1_INIZIO_RUOLO
-            VV = Campo.OttieniValoreDB(recordN1_InizioRuolo, True)
-            SQL &= " AND InizioRuolo." & Campo.Nome & IIf(VV = "NULL", " IS ", "=") & VV
+            valoreDB = Campo.OttieniValoreDB(recordN1_InizioRuolo, True)
+            SQL &= " AND InizioRuolo." & Campo.Nome & IIf(valoreDB = "NULL", " IS ", "=") & valoreDB
         Next
 
         For Each Campo As InfoField In Me.Tracciato_RECORD_N5_FINE_RUOLO
-            VV = Campo.OttieniValoreDB(recordN5_FineRuolo, True)
-            SQL &= " AND FineRuolo." & Campo.Nome & IIf(VV = "NULL", " IS ", "=") & VV
+            valoreDB = Campo.OttieniValoreDB(recordN5_FineRuolo, True)
+            SQL &= " AND FineRuolo." & Campo.Nome & IIf(valoreDB = "NULL", " IS ", "=") & valoreDB
         Next
 
         For Each Campo As InfoField In Me.Tracciato_RECORD_N9_FINE_FILE
-            VV = Campo.OttieniValoreDB(RecordN9_FineFile, True)
-            SQL &= " AND FineFile." & Campo.Nome & IIf(VV = "NULL", " IS ", "=") & VV
+            valoreDB = Campo.OttieniValoreDB(RecordN9_FineFile, True)
+            SQL &= " AND FineFile." & Campo.Nome & IIf(valoreDB = "NULL", " IS ", "=") & valoreDB
         Next
 
         DB.ExecQry(SQL, tbPerControllo)
@@ -296,7 +296,7 @@ Public Class RuoloImport
                 CodiceTipoPersona = ""
                 RaiseEvent MessaggioImport("Importazione riga " & ConRighe.ToString & " di " & TotRighe.ToString, pathFile)
 
-                If Not SettaTracciato(Riga.Substring(0, 2), Tracciato, NomeTabella, NomeID) Then
+                If Not SettaTracciato(Riga.Substring(INDICE_CARETTERE_ID_TRACCIATO, 2), Tracciato, NomeTabella, NomeID) Then
                     Continue Do
                 End If
 
