@@ -96,14 +96,10 @@ Public Class InfoField
     ''' Ottiene il valore del campo da una stringa in Output a video
     ''' </summary>
     Public Function OttieniValore(ByVal str As String) As String
-        Dim ris As String
-
         ' Throws ArgumentOutOfRangeException when the record is shorter than InizioCampo +
         ' Lunghezza, or when either is still the constructor default of -1. Padding spaces are
         ' trimmed after the cut.
-        ris = str.Substring(Me.InizioCampo, Me.Lunghezza).Trim()
-
-        Return ris
+        Return str.Substring(Me.InizioCampo, Me.Lunghezza).Trim()
     End Function
 
     ''' <summary>
