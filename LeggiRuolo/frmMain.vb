@@ -32,8 +32,7 @@ Public Class frmMain
     End Sub
     Sub InizializzaInformazioniVersioneLicenzaUtente()
         lblDescrizioneLogIn.Text = "Utente attualmente connesso:" & Sicurezza.Username & " in data " & Date.Now.ToString
-        ' The build number must match the one passed to ControllaAggiornamento.
-        Me.Text = "Leggi Ruolo  v. " & 4 & "." & 1 & " Build " & 24
+        Me.Text = "Leggi Ruolo  v. 4.1 Build " & AggiornamentiVersione.BUILD
 
         ' With a list of municipality licenses the label shows only the municipality name, without
         ' the "al Comune di" prefix.
@@ -146,8 +145,7 @@ Public Class frmMain
         Try
             Dim classeaggiornamento As New Updater.Classi.Aggiornamento
 
-            ' 24 is the same build number shown in the window title, so keep the two in step.
-            classeaggiornamento.ControllaAggiornamento(24, True)
+            classeaggiornamento.ControllaAggiornamento(AggiornamentiVersione.BUILD, True)
 
         Catch ex As Exception
             MessageBox.Show("Impossibile controllare la presenza di aggiornamenti." _
