@@ -27,7 +27,7 @@ Partial Class frmMain
         Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ConfigurazioneIniziale = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItemConfigurazioneConnession = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItemConfigurazioneCollegamento = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItemBackupDB = New System.Windows.Forms.ToolStripMenuItem()
         Me.EsciToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ImportToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -37,7 +37,7 @@ Partial Class frmMain
         Me.CambioPasswordToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.tlsiLicenza = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItemInfoVersione = New System.Windows.Forms.ToolStripMenuItem()
         Me.InformazioniSulProgrammaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.tlsMenu = New System.Windows.Forms.ToolStrip()
         Me.btnEsci = New System.Windows.Forms.ToolStripButton()
@@ -58,7 +58,7 @@ Partial Class frmMain
         Me.Label2 = New System.Windows.Forms.Label()
         Me.bckComandi = New System.ComponentModel.BackgroundWorker()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItemApriCartellaDatabase = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.tlsMenu.SuspendLayout()
         Me.Panel1.SuspendLayout()
@@ -77,7 +77,7 @@ Partial Class frmMain
         '
         'FileToolStripMenuItem
         '
-        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConfigurazioneIniziale, Me.ToolStripMenuItemConfigurazioneConnession, Me.ToolStripMenuItem5, Me.ToolStripMenuItemBackupDB, Me.ToolStripMenuItem3, Me.EsciToolStripMenuItem})
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConfigurazioneIniziale, Me.ToolStripMenuItemConfigurazioneConnession, Me.ToolStripMenuItemConfigurazioneCollegamento, Me.ToolStripMenuItemBackupDB, Me.ToolStripMenuItemApriCartellaDatabase, Me.EsciToolStripMenuItem})
         Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
         Me.FileToolStripMenuItem.Size = New System.Drawing.Size(44, 24)
         Me.FileToolStripMenuItem.Text = "File"
@@ -96,11 +96,11 @@ Partial Class frmMain
         Me.ToolStripMenuItemConfigurazioneConnession.Size = New System.Drawing.Size(334, 24)
         Me.ToolStripMenuItemConfigurazioneConnession.Text = "Configurazione connessione prodotti"
         '
-        'ToolStripMenuItem5
+        'ToolStripMenuItemConfigurazioneCollegamento
         '
-        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
-        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(334, 24)
-        Me.ToolStripMenuItem5.Text = "Configurazione collegamento prodotti"
+        Me.ToolStripMenuItemConfigurazioneCollegamento.Name = "ToolStripMenuItemConfigurazioneCollegamento"
+        Me.ToolStripMenuItemConfigurazioneCollegamento.Size = New System.Drawing.Size(334, 24)
+        Me.ToolStripMenuItemConfigurazioneCollegamento.Text = "Configurazione collegamento prodotti"
         '
         'ToolStripMenuItemBackupDB
         '
@@ -156,16 +156,16 @@ Partial Class frmMain
         '
         'ToolStripMenuItem1
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.InformazioniSulProgrammaToolStripMenuItem})
+        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItemInfoVersione, Me.InformazioniSulProgrammaToolStripMenuItem})
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Size = New System.Drawing.Size(28, 24)
         Me.ToolStripMenuItem1.Text = "?"
         '
-        'ToolStripMenuItem2
+        'ToolStripMenuItemInfoVersione
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(267, 24)
-        Me.ToolStripMenuItem2.Text = "Info sulla versione"
+        Me.ToolStripMenuItemInfoVersione.Name = "ToolStripMenuItemInfoVersione"
+        Me.ToolStripMenuItemInfoVersione.Size = New System.Drawing.Size(267, 24)
+        Me.ToolStripMenuItemInfoVersione.Text = "Info sulla versione"
         '
         'InformazioniSulProgrammaToolStripMenuItem
         '
@@ -363,11 +363,11 @@ Partial Class frmMain
         Me.PictureBox1.TabIndex = 3
         Me.PictureBox1.TabStop = False
         '
-        'ToolStripMenuItem3
+        'ToolStripMenuItemApriCartellaDatabase
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(334, 24)
-        Me.ToolStripMenuItem3.Text = "Apri cartella Database"
+        Me.ToolStripMenuItemApriCartellaDatabase.Name = "ToolStripMenuItemApriCartellaDatabase"
+        Me.ToolStripMenuItemApriCartellaDatabase.Size = New System.Drawing.Size(334, 24)
+        Me.ToolStripMenuItemApriCartellaDatabase.Text = "Apri cartella Database"
         '
         'frmMain
         '
@@ -421,18 +421,18 @@ Partial Class frmMain
     Friend WithEvents btnControllaAggiornamenti As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnRiepilogoFlussi As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnEsploraDati As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemInfoVersione As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItemBackupDB As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ConfigurazioneIniziale As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItemConfigurazioneConnession As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnEsportaCSV As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnImportFlussiTarsu As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnSync As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemConfigurazioneCollegamento As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents bckComandi As System.ComponentModel.BackgroundWorker
     Friend WithEvents btnSuggerimenti As System.Windows.Forms.ToolStripButton
     Friend WithEvents tlsiLicenza As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lblLicenzaSelezionata As System.Windows.Forms.Label
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemApriCartellaDatabase As System.Windows.Forms.ToolStripMenuItem
 
 End Class

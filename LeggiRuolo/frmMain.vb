@@ -181,7 +181,7 @@ Public Class frmMain
         X.ShowDialog(Me)
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub ToolStripMenuItemInfoVersione_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemInfoVersione.Click
         Dim x As New frmInfoVersione
         x.ShowDialog()
     End Sub
@@ -243,7 +243,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem5_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem5.Click
+    Private Sub ToolStripMenuItemConfigurazioneCollegamento_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemConfigurazioneCollegamento.Click
         Dim f As New LicenseManager.frmConfigureLink
         f.Icon = My.Resources.LeggiRuoloIcona
         f.ShowDialog()
@@ -339,7 +339,7 @@ Public Class frmMain
         Process.Start("xdg-open", "http://associazione.example/index.php?option=com_resource&view=article&article=19143&Itemid=353")
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
+    Private Sub ToolStripMenuItemApriCartellaDatabase_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemApriCartellaDatabase.Click
         ' Opens the folder one level above the database file's folder, e.g. C:\Dati\DB\ruolo.mdf
         ' gives C:\Dati.
         Process.Start("xdg-open", """" & System.IO.Directory.GetParent(IO.Path.GetDirectoryName(LicenseManager.ProductConfiguration.Current.NomeDatabase)).FullName & """")
