@@ -84,21 +84,21 @@ Public Class frmReportConfronto
             pbxPDF.Visible = False
             pnlStep1.Enabled = False
 
-            Dim progMinuta, cataDMtarsu As String
+            Dim idImport, progMinuta As String
             ' The combo value is one letter followed by two parts separated by "ç". The part
-            ' before the first "ç" goes out as progMinuta and the part after it as cataDMtarsu;
+            ' before the first "ç" is the import id and the part after it the progMinuta;
             ' text after a second "ç" is ignored. A value with no "ç" makes the index (1) below
             ' throw on the UI thread, before the worker starts.
-            progMinuta = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(0).ToString
-            cataDMtarsu = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(1).ToString
+            idImport = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(0).ToString
+            progMinuta = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(1).ToString
 
             ' The array is read by position in DoWork and then by PreparaReport. Element 0 becomes
             ' filtroTipoDati, 1 filtroRuolo, 2 filtroCatDMTarsu, 3 nomeFileCSV, 4 tipoRuolo, 5
-            ' nomeFilePDF and 6 progMinuta. So the local progMinuta arrives as filtroRuolo, the
-            ' text box arrives as filtroCatDMTarsu, and cataDMtarsu arrives as progMinuta.
+            ' nomeFilePDF and 6 progMinuta. So idImport arrives as filtroRuolo and the text box
+            ' as filtroCatDMTarsu.
             ' Reordering this list or the parameter list shifts every filter. Both file names are
             ' sent; only the one for the chosen format is used.
-            bckPreparaReport.RunWorkerAsync(New Object() {cmbFiltroDati.SelectedIndex.ToString, progMinuta, txtFiltroCategoriaDatiMetriciTARSU.Text, txtNomeFileCSV.Text, OttieniTipoRuolo(), txtNomeFilePDF.Text, cataDMtarsu})
+            bckPreparaReport.RunWorkerAsync(New Object() {cmbFiltroDati.SelectedIndex.ToString, idImport, txtFiltroCategoriaDatiMetriciTARSU.Text, txtNomeFileCSV.Text, OttieniTipoRuolo(), txtNomeFilePDF.Text, progMinuta})
 
         End If
     End Sub
@@ -2258,16 +2258,16 @@ Public Class frmReportConfronto
             pbxPDF.Visible = False
             pnlStep1.Enabled = False
 
-            Dim progMinuta, cataDMtarsu As String
+            Dim idImport, progMinuta As String
             ' This has the same split as in the CSV handler, and the same need for at least one
             ' "ç" after the first character.
-            progMinuta = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(0).ToString
-            cataDMtarsu = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(1).ToString
+            idImport = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(0).ToString
+            progMinuta = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç"c)(1).ToString
 
 
             ' This is the same positional array as in the CSV handler. Only produciPdf differs,
             ' and PreparaReport reads it on the worker to choose the PDF writers.
-            bckPreparaReport.RunWorkerAsync(New Object() {cmbFiltroDati.SelectedIndex.ToString, progMinuta, txtFiltroCategoriaDatiMetriciTARSU.Text, txtNomeFileCSV.Text, OttieniTipoRuolo(), txtNomeFilePDF.Text, cataDMtarsu})
+            bckPreparaReport.RunWorkerAsync(New Object() {cmbFiltroDati.SelectedIndex.ToString, idImport, txtFiltroCategoriaDatiMetriciTARSU.Text, txtNomeFileCSV.Text, OttieniTipoRuolo(), txtNomeFilePDF.Text, progMinuta})
 
         End If
 
