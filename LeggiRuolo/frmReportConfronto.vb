@@ -973,9 +973,9 @@ Public Class frmReportConfronto
         Dim errori As Integer = 0
         Dim ok As Boolean
         Dim testoRiga As String
-        ' numeroCaratteri counts lines written to the current file. numeroFile numbers the files,
+        ' numeroRigheFile counts lines written to the current file. numeroFile numbers the files,
         ' starting at 1, so the first split file gets _2.
-        Dim numeroFile, numeroCaratteri As Integer
+        Dim numeroFile, numeroRigheFile As Integer
 
         Dim numeroRiga As Integer
         Dim numeroFabbricati As String
@@ -1034,7 +1034,7 @@ Public Class frmReportConfronto
                         ";Cod.Fisc;Cognome/Denominazione e Nome;Data nasc.;Luogo nasc./ Sede;Sesso;"
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     testoRiga = FormattaValoreCsv(numeroRiga) & _
                     ";A;I;"
@@ -1065,7 +1065,7 @@ Public Class frmReportConfronto
                     ";"
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     ' The building title line is written only when there is at least one building.
                     ' A subject without buildings has only its two A lines.
@@ -1095,7 +1095,7 @@ Public Class frmReportConfronto
                         "SCALA"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     End If
 
@@ -1177,7 +1177,7 @@ Public Class frmReportConfronto
                             FormattaValoreCsv(row("Scala").ToString)
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     Next
 
@@ -1190,11 +1190,10 @@ Public Class frmReportConfronto
             Catch ex As Exception
                 errori = errori + 1
             End Try
-            ' This runs after every subject, whether written, skipped or failed. numeroCaratteri
-            ' counts lines in the current file, not characters. Group numbering carries on across
-            ' files.
-            If numeroCaratteri > maxRecordExcel Then
-                numeroCaratteri = 0
+            ' This runs after every subject, whether written, skipped or failed. Group numbering
+            ' carries on across files.
+            If numeroRigheFile > maxRecordExcel Then
+                numeroRigheFile = 0
                 numeroFile = numeroFile + 1
                 sb.Close()
                 ' The new name is nomeFile with "_" and the file number inserted before its last
@@ -1220,7 +1219,7 @@ Public Class frmReportConfronto
         Dim errori As Integer = 0
         Dim ok As Boolean
         Dim testoRiga As String
-        Dim numeroFile, numeroCaratteri As Integer
+        Dim numeroFile, numeroRigheFile As Integer
 
         Dim numeroRiga As Integer
         Dim numeroFabbricati As String
@@ -1271,7 +1270,7 @@ Public Class frmReportConfronto
                         ";Cod.Fisc;Cognome/Denominazione e Nome;Data nasc.;Luogo nasc./ Sede;Sesso;"
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     testoRiga = FormattaValoreCsv(numeroRiga) & _
                     ";A;I;"
@@ -1302,7 +1301,7 @@ Public Class frmReportConfronto
                     ";"
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     If dtFabbricati2.Rows.Count > 0 Then
 
@@ -1329,7 +1328,7 @@ Public Class frmReportConfronto
                         "SCALA"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     End If
 
@@ -1411,7 +1410,7 @@ Public Class frmReportConfronto
                             FormattaValoreCsv(row("Scala").ToString)
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     Next
 
@@ -1424,8 +1423,8 @@ Public Class frmReportConfronto
             End Try
             ' Runs after every subject. A file past maxRecordExcel lines is closed and the next
             ' one is opened.
-            If numeroCaratteri > maxRecordExcel Then
-                numeroCaratteri = 0
+            If numeroRigheFile > maxRecordExcel Then
+                numeroRigheFile = 0
                 numeroFile = numeroFile + 1
                 sb.Close()
                 ' The split name is built as in CsvTarsuPostel: "rep.csv" becomes "rep_2.csv" for
@@ -1451,7 +1450,7 @@ Public Class frmReportConfronto
         Dim errori As Integer = 0
         Dim ok As Boolean
         Dim testoRiga As String
-        Dim numeroCaratteri As Integer
+        Dim numeroRigheFile As Integer
 
         ' contatorePagina numbers the output files, starting at 1, so the first split file gets
         ' _2.
@@ -1465,8 +1464,8 @@ Public Class frmReportConfronto
         Dim ru As New RuoloEsplora
         Dim ta As New Tarsu
 
-        Dim dtPostel, dt, dtCartesianoPartiteETributi, dtFabbricati, dtFabbricati2 As DataTable
-        dtPostel = Nothing
+        Dim dtScarti, dt, dtCartesianoPartiteETributi, dtFabbricati, dtFabbricati2 As DataTable
+        dtScarti = Nothing
 
         contatorePagina = 1
         numeroRiga = 1
@@ -1474,7 +1473,7 @@ Public Class frmReportConfronto
         ' This is loaded only for the two modes that compare CFs; otherwise it stays Nothing and
         ' is not read.
         If filtroTipoDati = TipoExport.EsistentiSoloSuLeggiRuolo Or filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu Then
-            dtPostel = ta.SoggettiOttieniCodiceFiscalePIVA()
+            dtScarti = ta.SoggettiOttieniCodiceFiscalePIVA()
         End If
 
         dt = ru.IntestatarioRicercaPostel("", "", "", "", "", "", filtroRuolo, "", filtroCatDMTarsu)
@@ -1494,8 +1493,8 @@ Public Class frmReportConfronto
                 ' Same mode rules as the PDF exports, keyed on CODFISC.
                 If filtroTipoDati = TipoExport.EsistentiSoloSuLeggiRuolo Then
 
-                    For k As Integer = 0 To dtPostel.Rows.Count - 1
-                        If dt.Rows(cont)("CODFISC").ToString.ToUpper.Trim = dtPostel.Rows(k)("CF").ToString.ToUpper.Trim And dt.Rows(cont)("CODFISC").ToString.Trim <> "" And dtPostel.Rows(k)("CF").ToString.Trim <> "" Then
+                    For k As Integer = 0 To dtScarti.Rows.Count - 1
+                        If dt.Rows(cont)("CODFISC").ToString.ToUpper.Trim = dtScarti.Rows(k)("CF").ToString.ToUpper.Trim And dt.Rows(cont)("CODFISC").ToString.Trim <> "" And dtScarti.Rows(k)("CF").ToString.Trim <> "" Then
                             ok = False
                             Exit For
                         End If
@@ -1503,8 +1502,8 @@ Public Class frmReportConfronto
 
                 ElseIf filtroTipoDati = TipoExport.EsistentiLeggiRuoloLeggiTarsu Then
                     ok = False
-                    For k As Integer = 0 To dtPostel.Rows.Count - 1
-                        If dt.Rows(cont)("CODFISC").ToString.ToUpper.Trim = dtPostel.Rows(k)("CF").ToString.ToUpper.Trim And dt.Rows(cont)("CODFISC").ToString.Trim <> "" And dtPostel.Rows(k)("CF").ToString.Trim <> "" Then
+                    For k As Integer = 0 To dtScarti.Rows.Count - 1
+                        If dt.Rows(cont)("CODFISC").ToString.ToUpper.Trim = dtScarti.Rows(k)("CF").ToString.ToUpper.Trim And dt.Rows(cont)("CODFISC").ToString.Trim <> "" And dtScarti.Rows(k)("CF").ToString.Trim <> "" Then
                             ok = True
                             Exit For
                         End If
@@ -1524,7 +1523,7 @@ Public Class frmReportConfronto
                         ";Cod.Fisc;Cognome/Denominazione e Nome;Indirizzo;Civico;Cap;Comune;"
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     testoRiga = FormattaValoreCsv(numeroRiga) & _
                     ";A;I;"
@@ -1559,7 +1558,7 @@ Public Class frmReportConfronto
                         ";"
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     ' Items are looked up by fIDImport and IDRigaPoste of this holder.
                     dtCartesianoPartiteETributi = ru.DatiContabiliRicercaPostel(dt.Rows(cont)("fIDImport").ToString, dt.Rows(cont)("IDRigaPoste").ToString)
@@ -1577,7 +1576,7 @@ Public Class frmReportConfronto
                             "Cat.;"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     End If
 
@@ -1615,7 +1614,7 @@ Public Class frmReportConfronto
                         ";"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     Next
 
@@ -1652,7 +1651,7 @@ Public Class frmReportConfronto
                                 "Scala;"
 
                             sb.WriteLine(testoRiga)
-                            numeroCaratteri = numeroCaratteri + 1
+                            numeroRigheFile = numeroRigheFile + 1
 
                         End If
 
@@ -1739,7 +1738,7 @@ Public Class frmReportConfronto
                                 ";"
 
                             sb.WriteLine(testoRiga)
-                            numeroCaratteri = numeroCaratteri + 1
+                            numeroRigheFile = numeroRigheFile + 1
 
                         Next
 
@@ -1756,8 +1755,8 @@ Public Class frmReportConfronto
 
             ' Runs after every holder, written, skipped or failed; group numbering continues in
             ' the next file.
-            If numeroCaratteri > maxRecordExcel Then
-                numeroCaratteri = 0
+            If numeroRigheFile > maxRecordExcel Then
+                numeroRigheFile = 0
                 contatorePagina = contatorePagina + 1
                 sb.Close()
                 ' The split name is built from nomeFile with "_" and contatorePagina
@@ -1784,7 +1783,7 @@ Public Class frmReportConfronto
         Dim errori As Integer = 0
         Dim ok As Boolean
         Dim testoRiga As String
-        Dim numeroCaratteri As Integer
+        Dim numeroRigheFile As Integer
 
         Dim numeroRiga, contatorePagina As Integer
         Dim numeroFabbricati As String
@@ -1858,7 +1857,7 @@ Public Class frmReportConfronto
                         ";Cod.Fisc;Cognome/Denominazione e Nome;Data nasc.;Luogo nasc.;Sesso;;;;;;;;;;Indirizzo;Civico;Cap;Comune;"
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     testoRiga = FormattaValoreCsv(numeroRiga) & _
                     ";A;I;"
@@ -1904,7 +1903,7 @@ Public Class frmReportConfronto
 
 
                     sb.WriteLine(testoRiga)
-                    numeroCaratteri = numeroCaratteri + 1
+                    numeroRigheFile = numeroRigheFile + 1
 
                     ' Items are looked up by fIDImport and codicePartita of this holder.
                     dtCartesianoPartiteETributi = ru.DatiContabiliRicercaL290(dt.Rows(cont)("fIDImport").ToString, dt.Rows(cont)("codicePartita").ToString)
@@ -1926,7 +1925,7 @@ Public Class frmReportConfronto
                             "Descrizione tributo;;;;"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     End If
 
@@ -1962,7 +1961,7 @@ Public Class frmReportConfronto
                         ";;;;"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     Next
 
@@ -1980,7 +1979,7 @@ Public Class frmReportConfronto
                             ";Cod.Fisc;Cognome/Denominazione e Nome;Data nasc.;Luogo nasc.;Sesso;;;;;;;;;;Indirizzo;Civico;Cap;Comune;"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     End If
 
@@ -2031,7 +2030,7 @@ Public Class frmReportConfronto
                         ";"
 
                         sb.WriteLine(testoRiga)
-                        numeroCaratteri = numeroCaratteri + 1
+                        numeroRigheFile = numeroRigheFile + 1
 
                     Next
 
@@ -2068,7 +2067,7 @@ Public Class frmReportConfronto
                                 "Scala;"
 
                             sb.WriteLine(testoRiga)
-                            numeroCaratteri = numeroCaratteri + 1
+                            numeroRigheFile = numeroRigheFile + 1
 
                         End If
 
@@ -2155,7 +2154,7 @@ Public Class frmReportConfronto
                                 ";"
 
                             sb.WriteLine(testoRiga)
-                            numeroCaratteri = numeroCaratteri + 1
+                            numeroRigheFile = numeroRigheFile + 1
 
                         Next
 
@@ -2171,8 +2170,8 @@ Public Class frmReportConfronto
 
             ' Runs after every holder, written, skipped or failed; group numbering continues in
             ' the next file.
-            If numeroCaratteri > maxRecordExcel Then
-                numeroCaratteri = 0
+            If numeroRigheFile > maxRecordExcel Then
+                numeroRigheFile = 0
                 contatorePagina = contatorePagina + 1
                 sb.Close()
                 ' The split name is built from nomeFile with "_" and contatorePagina
