@@ -297,9 +297,9 @@ Public Class frmReportConfronto
                         .AddCell(NewCell("Anno", 6, True, Nothing))
                         ' The fifth argument of NewCell is the horizontal alignment, not a column
                         ' span, so this header row still has exactly six cells.
-                        .AddCell(NewCell("Informazioni cartella", 6, True, Nothing, 2))
-                        .AddCell(NewCell("Imponibile", 6, True, Nothing, 2))
-                        .AddCell(NewCell("Imposta", 6, True, Nothing, 2))
+                        .AddCell(NewCell("Informazioni cartella", 6, True, Nothing, Element.ALIGN_RIGHT))
+                        .AddCell(NewCell("Imponibile", 6, True, Nothing, Element.ALIGN_RIGHT))
+                        .AddCell(NewCell("Imposta", 6, True, Nothing, Element.ALIGN_RIGHT))
                         .AddCell(NewCell("Cod.Tributo", 6, True, Nothing))
                         .AddCell(NewCell("Descrizione tributo", 6, True, Nothing))
                     End With
@@ -308,8 +308,8 @@ Public Class frmReportConfronto
                         With tableTributi
                             .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("AnnoRiferimento").ToString, 6, False, Nothing))
                             .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("InformazioniCartella").ToString, 6, False, Nothing))
-                            .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("Imponibile").ToString, 6, False, Nothing, 2))
-                            .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("Imposta").ToString, 6, False, Nothing, 2))
+                            .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("Imponibile").ToString, 6, False, Nothing, Element.ALIGN_RIGHT))
+                            .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("Imposta").ToString, 6, False, Nothing, Element.ALIGN_RIGHT))
                             .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("CodiceTributo").ToString, 6, False, Nothing))
                             .AddCell(NewCell(dtCartesianoPartiteETributi.Rows(y)("DescrizioneTributo").ToString, 6, False, Nothing))
 
@@ -2280,7 +2280,7 @@ Public Class frmReportConfronto
     ''' 0 the four per-side widths apply instead, and they default to 0, so cells draw no border of
     ''' their own.
     ''' </summary>
-    Function NewCell(ByVal text As String, Optional ByVal size As Integer = 7, Optional ByVal bold As Boolean = False, Optional ByVal color As iTextSharp.text.BaseColor = Nothing, Optional ByVal OrzAlign As Integer = 0, Optional ByVal VerAlign As Integer = 4, Optional ByVal colspan As Integer = 0, Optional ByVal rowspan As Integer = 0, Optional ByVal bCell As Integer = 0, Optional ByVal bTop As Integer = 0, Optional ByVal bLeft As Integer = 0, Optional ByVal bRight As Integer = 0, Optional ByVal bBottom As Integer = 0, Optional ByVal corsivo As Boolean = False, Optional ByVal borderColorBottom As Boolean = False) As Cell
+    Function NewCell(ByVal text As String, Optional ByVal size As Integer = 7, Optional ByVal bold As Boolean = False, Optional ByVal color As iTextSharp.text.BaseColor = Nothing, Optional ByVal OrzAlign As Integer = Element.ALIGN_LEFT, Optional ByVal VerAlign As Integer = Element.ALIGN_TOP, Optional ByVal colspan As Integer = 0, Optional ByVal rowspan As Integer = 0, Optional ByVal bCell As Integer = 0, Optional ByVal bTop As Integer = 0, Optional ByVal bLeft As Integer = 0, Optional ByVal bRight As Integer = 0, Optional ByVal bBottom As Integer = 0, Optional ByVal corsivo As Boolean = False, Optional ByVal borderColorBottom As Boolean = False) As Cell
 
         Dim cella As New Cell(MyFont(text, size, bold, corsivo))
 
@@ -2317,28 +2317,24 @@ Public Class frmReportConfronto
     ''' </summary>
     Private Function MyFont(ByVal text As String, ByVal size As Integer, Optional ByVal bold As Boolean = False, Optional ByVal corsivo As Boolean = False) As iTextSharp.text.Phrase
 
-        Dim testo As Phrase
         Dim corsivoOBold As Integer
 
         If bold Then
             If corsivo Then
-                corsivoOBold = 3
+                corsivoOBold = iTextSharp.text.Font.BOLDITALIC
             Else
-                corsivoOBold = 1
+                corsivoOBold = iTextSharp.text.Font.BOLD
             End If
         Else
             If corsivo Then
-                corsivoOBold = 2
+                corsivoOBold = iTextSharp.text.Font.ITALIC
             Else
-                corsivoOBold = 0
+                corsivoOBold = iTextSharp.text.Font.NORMAL
             End If
         End If
 
 
-        testo = New Phrase(text, FontFactory.GetFont("Helvetica", size, corsivoOBold))
-
-
-        Return testo
+        Return New Phrase(text, FontFactory.GetFont("Helvetica", size, corsivoOBold))
 
     End Function
 
