@@ -93,12 +93,12 @@ Public Class frmEsplora
             CaricamentoMostra()
 
             ' The role combo value packs three fields: the first character is the role type, and
-            ' the rest splits on "ç" into year and number. For example, "L2010ç3" gives tipo "L",
-            ' anno "2010" and numero "3". A value without "ç" makes index 1 throw, and the Catch
+            ' the rest splits on "ç" into import id and progMinuta. For example, "L12ç3" gives tipo
+            ' "L", import "12" and minuta "3". A value without "ç" makes index 1 throw, and the Catch
             ' below reports it and ends the search state set above.
             Dim tipoRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(0, 1)
-            Dim annoRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(0).ToString
-            Dim numeroRuolo As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(1).ToString
+            Dim idImport As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(0).ToString
+            Dim progMinuta As String = Fn.ComboOttieniValore(cmbFiltroRuolo).ToString.Substring(1).Split("ç")(1).ToString
 
             ' The position of each item in this array is its e.Argument index in
             ' bckRicerca_DoWork, so any reordering here must be mirrored there. The Postel branch
@@ -117,8 +117,8 @@ Public Class frmEsplora
                          txtFiltroIntestatarioRSIndirizzo.Text,
                          txtFiltroIntestatarioRSCivico.Text,
                          txtFiltroIntestatarioRSComune.Text,
-                         annoRuolo,
-                         numeroRuolo,
+                         idImport,
+                         progMinuta,
                          cmbFiltroIncrocio.SelectedIndex.ToString,
                          txtFiltroCategoriaDatiMetriciTARSU.Text
                          }
@@ -808,7 +808,7 @@ Public Class frmEsplora
                     Dim Sezione = String.Empty
                     Dim Foglio = String.Empty
                     Dim Particella = String.Empty
-                    Dim Sub_e = String.Empty
+                    Dim SubParticella = String.Empty
                     Dim Ubicazione = String.Empty
                     Dim SubSoggetto = String.Empty
                     Dim Categoria = String.Empty
@@ -832,7 +832,7 @@ Public Class frmEsplora
                         Sezione = grdDatiMetriciTarsu.SelectedRows(0).Cells("SezUrb").Value.ToString
                         Foglio = grdDatiMetriciTarsu.SelectedRows(0).Cells("Foglio").Value.ToString
                         Particella = grdDatiMetriciTarsu.SelectedRows(0).Cells("Numero").Value.ToString
-                        Sub_e = grdDatiMetriciTarsu.SelectedRows(0).Cells("Denominatore").Value.ToString
+                        SubParticella = grdDatiMetriciTarsu.SelectedRows(0).Cells("Denominatore").Value.ToString
                         SubSoggetto = grdDatiMetriciTarsu.SelectedRows(0).Cells("Sub").Value.ToString
                         Ubicazione = grdDatiMetriciTarsu.SelectedRows(0).Cells("IndirizzoFabbricato").Value.ToString
                         Categoria = grdDatiMetriciTarsu.SelectedRows(0).Cells("Categoria").Value.ToString
@@ -852,7 +852,7 @@ Public Class frmEsplora
                     azione.Parametri.Add(Sezione)
                     azione.Parametri.Add(Foglio)
                     azione.Parametri.Add(Particella)
-                    azione.Parametri.Add(Sub_e)
+                    azione.Parametri.Add(SubParticella)
                     azione.Parametri.Add(SubSoggetto)
 
                     azione.Parametri.Add(Ubicazione)
