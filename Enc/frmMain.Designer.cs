@@ -44,10 +44,10 @@ namespace Enc
             mnuFileConfigurazioneIniziale = new ToolStripMenuItem();
             mnuFileConfigurazioneCollegamentoProdotti = new ToolStripMenuItem();
             mnuFileBackupDatabase = new ToolStripMenuItem();
-            ToolStripMenuItem1 = new ToolStripMenuItem();
+            mnuFileApriCartellaDatabase = new ToolStripMenuItem();
             configurazioneSistemaToolStripMenuItem = new ToolStripMenuItem();
             mnuFileEsci = new ToolStripMenuItem();
-            toolStripMenuItem2 = new ToolStripMenuItem();
+            mnuSicurezza = new ToolStripMenuItem();
             cambioPasswordToolStripMenuItem = new ToolStripMenuItem();
             tlsiLicenza = new ToolStripMenuItem();
             Label2 = new Label();
@@ -174,7 +174,7 @@ namespace Enc
             // menuStrip
             // 
             menuStrip.BackColor = System.Drawing.SystemColors.Control;
-            menuStrip.Items.AddRange(new ToolStripItem[] { mnuFile, toolStripMenuItem2, tlsiLicenza, mnuInfo });
+            menuStrip.Items.AddRange(new ToolStripItem[] { mnuFile, mnuSicurezza, tlsiLicenza, mnuInfo });
             menuStrip.Location = new System.Drawing.Point(0, 0);
             menuStrip.Name = "menuStrip";
             menuStrip.Size = new System.Drawing.Size(1237, 28);
@@ -183,7 +183,7 @@ namespace Enc
             // 
             // mnuFile
             // 
-            mnuFile.DropDownItems.AddRange(new ToolStripItem[] { mnuFileConfigurazioneIniziale, mnuFileConfigurazioneCollegamentoProdotti, mnuFileBackupDatabase, ToolStripMenuItem1, configurazioneSistemaToolStripMenuItem, mnuFileEsci });
+            mnuFile.DropDownItems.AddRange(new ToolStripItem[] { mnuFileConfigurazioneIniziale, mnuFileConfigurazioneCollegamentoProdotti, mnuFileBackupDatabase, mnuFileApriCartellaDatabase, configurazioneSistemaToolStripMenuItem, mnuFileEsci });
             mnuFile.Name = "mnuFile";
             mnuFile.Size = new System.Drawing.Size(44, 24);
             mnuFile.Text = "File";
@@ -210,12 +210,12 @@ namespace Enc
             mnuFileBackupDatabase.Text = "Backup Database";
             mnuFileBackupDatabase.Click += new System.EventHandler(mnuFileBackupDatabase_Click);
             // 
-            // ToolStripMenuItem1
+            // mnuFileApriCartellaDatabase
             // 
-            ToolStripMenuItem1.Name = "ToolStripMenuItem1";
-            ToolStripMenuItem1.Size = new System.Drawing.Size(334, 24);
-            ToolStripMenuItem1.Text = "Apri cartella Database";
-            ToolStripMenuItem1.Click += new System.EventHandler(ToolStripMenuItem1_Click);
+            mnuFileApriCartellaDatabase.Name = "mnuFileApriCartellaDatabase";
+            mnuFileApriCartellaDatabase.Size = new System.Drawing.Size(334, 24);
+            mnuFileApriCartellaDatabase.Text = "Apri cartella Database";
+            mnuFileApriCartellaDatabase.Click += new System.EventHandler(mnuFileApriCartellaDatabase_Click);
             // 
             // configurazioneSistemaToolStripMenuItem
             // 
@@ -232,12 +232,12 @@ namespace Enc
             mnuFileEsci.Text = "Esci";
             mnuFileEsci.Click += new System.EventHandler(mnuFileEsci_Click);
             // 
-            // toolStripMenuItem2
+            // mnuSicurezza
             // 
-            toolStripMenuItem2.DropDownItems.AddRange(new ToolStripItem[] { cambioPasswordToolStripMenuItem });
-            toolStripMenuItem2.Name = "toolStripMenuItem2";
-            toolStripMenuItem2.Size = new System.Drawing.Size(83, 24);
-            toolStripMenuItem2.Text = "Sicurezza";
+            mnuSicurezza.DropDownItems.AddRange(new ToolStripItem[] { cambioPasswordToolStripMenuItem });
+            mnuSicurezza.Name = "mnuSicurezza";
+            mnuSicurezza.Size = new System.Drawing.Size(83, 24);
+            mnuSicurezza.Text = "Sicurezza";
             // 
             // cambioPasswordToolStripMenuItem
             // 
@@ -378,7 +378,7 @@ namespace Enc
         internal ToolStripMenuItem mnuFileConfigurazioneIniziale;
         internal ToolStripMenuItem mnuFileConfigurazioneCollegamentoProdotti;
         internal ToolStripMenuItem mnuFileBackupDatabase;
-        internal ToolStripMenuItem ToolStripMenuItem1;
+        internal ToolStripMenuItem mnuFileApriCartellaDatabase;
         internal ToolStripMenuItem mnuFileEsci;
         internal ToolStripMenuItem mnuInfo;
         internal ToolStripMenuItem mnuInfoVersione;
@@ -392,7 +392,7 @@ namespace Enc
         internal Label lblDescrizioneLogIn;
         internal Label Label1;
         private ToolStripMenuItem tlsiLicenza;
-        private ToolStripMenuItem toolStripMenuItem2;
+        private ToolStripMenuItem mnuSicurezza;
         private ToolStripMenuItem cambioPasswordToolStripMenuItem;
     }
 }

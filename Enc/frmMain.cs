@@ -126,7 +126,7 @@ namespace Enc
             frm.ShowDialog();
         }
 
-        private void ToolStripMenuItem1_Click(object sender, EventArgs e)
+        private void mnuFileApriCartellaDatabase_Click(object sender, EventArgs e)
         {
             // Opens the parent of the folder that holds the database file, e.g. C:\Dati\Enc\db.mdf
             // opens C:\Dati.
