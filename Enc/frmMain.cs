@@ -135,14 +135,14 @@ namespace Enc
 
         private void mnuInfoVersione_Click(object sender, EventArgs e)
         {
-            UIElement.Forms.frmInfo frm = new UIElement.Forms.frmInfo("MISANOR", "0000000000", "segreteria@associazione.example", 1.ToString(), 0.ToString(), 0.ToString()) { Icon = Properties.Resources.enc };
+            UIElement.Forms.frmInfo frm = new UIElement.Forms.frmInfo("MISANOR", "0000000000", "segreteria@associazione.example", "1", "0", "0") { Icon = Properties.Resources.enc };
             frm.ShowDialog();
         }
 
         private void mnuInfoProgramma_Click(object sender, EventArgs e)
         {
             int intVersione = 1;
-            var frm = new frmInfoVersione(intVersione.ToString(), 0.ToString(), 0.ToString(), "NOVITA E MODIFICHE VERSIONI:\n\n1.0.0\n-Rilascio versione") { Icon = Properties.Resources.enc };
+            var frm = new frmInfoVersione(intVersione.ToString(), "0", "0", "NOVITA E MODIFICHE VERSIONI:\n\n1.0.0\n-Rilascio versione") { Icon = Properties.Resources.enc };
             frm.ShowDialog();
         }
 
@@ -307,8 +307,7 @@ namespace Enc
                 var frm = new frmExploreData();
                 // par must be a List<string> with at least one element, and only the first element
                 // is used. An empty list throws.
-                frm.ShowDialog((IWin32Window)this, ((List<string>)par)[0].ToString());
-                return;
+                frm.ShowDialog(this, ((List<string>)par)[0]);
             });
         }
     }
