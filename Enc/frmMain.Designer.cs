@@ -76,7 +76,7 @@ namespace Enc
             // PictureBox2
             // 
             PictureBox2.Dock = DockStyle.Top;
-            PictureBox2.Image = (System.Drawing.Image)Properties.Resources.anutelmain;
+            PictureBox2.Image = Properties.Resources.anutelmain;
             PictureBox2.Location = new System.Drawing.Point(0, 103);
             PictureBox2.Name = "PictureBox2";
             PictureBox2.Size = new System.Drawing.Size(1237, 126);
@@ -117,7 +117,7 @@ namespace Enc
             // 
             // btnEsploraDati
             // 
-            btnEsploraDati.Image = (System.Drawing.Image)Properties.Resources.Search_64;
+            btnEsploraDati.Image = Properties.Resources.Search_64;
             btnEsploraDati.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnEsploraDati.Name = "btnEsploraDati";
             btnEsploraDati.Size = new System.Drawing.Size(92, 72);
@@ -128,7 +128,7 @@ namespace Enc
             // 
             // btnImportFlussi
             // 
-            btnImportFlussi.Image = (System.Drawing.Image)Properties.Resources.fileimport_64;
+            btnImportFlussi.Image = Properties.Resources.fileimport_64;
             btnImportFlussi.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnImportFlussi.Name = "btnImportFlussi";
             btnImportFlussi.Size = new System.Drawing.Size(95, 72);
@@ -140,7 +140,7 @@ namespace Enc
             // 
             // btnRiepilogoFlussi
             // 
-            btnRiepilogoFlussi.Image = (System.Drawing.Image)Properties.Resources.docs2_1st_important_64;
+            btnRiepilogoFlussi.Image = Properties.Resources.docs2_1st_important_64;
             btnRiepilogoFlussi.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnRiepilogoFlussi.Name = "btnRiepilogoFlussi";
             btnRiepilogoFlussi.Size = new System.Drawing.Size(115, 72);
@@ -151,7 +151,7 @@ namespace Enc
             // 
             // btnControllaAggiornamenti
             // 
-            btnControllaAggiornamenti.Image = (System.Drawing.Image)Properties.Resources.update;
+            btnControllaAggiornamenti.Image = Properties.Resources.update;
             btnControllaAggiornamenti.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnControllaAggiornamenti.Name = "btnControllaAggiornamenti";
             btnControllaAggiornamenti.Size = new System.Drawing.Size(176, 72);
@@ -162,7 +162,7 @@ namespace Enc
             // 
             // btnSuggerimenti
             // 
-            btnSuggerimenti.Image = (System.Drawing.Image)Properties.Resources.MisanorIcona;
+            btnSuggerimenti.Image = Properties.Resources.MisanorIcona;
             btnSuggerimenti.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnSuggerimenti.Name = "btnSuggerimenti";
             btnSuggerimenti.Size = new System.Drawing.Size(102, 72);
@@ -190,7 +190,7 @@ namespace Enc
             // 
             // mnuFileConfigurazioneIniziale
             // 
-            mnuFileConfigurazioneIniziale.Image = (System.Drawing.Image)Properties.Resources.Database_1_64x64;
+            mnuFileConfigurazioneIniziale.Image = Properties.Resources.Database_1_64x64;
             mnuFileConfigurazioneIniziale.Name = "mnuFileConfigurazioneIniziale";
             mnuFileConfigurazioneIniziale.Size = new System.Drawing.Size(334, 24);
             mnuFileConfigurazioneIniziale.Text = "Configurazione iniziale";
@@ -226,7 +226,7 @@ namespace Enc
             // 
             // mnuFileEsci
             // 
-            mnuFileEsci.Image = (System.Drawing.Image)Properties.Resources.ErrorCircle_64;
+            mnuFileEsci.Image = Properties.Resources.ErrorCircle_64;
             mnuFileEsci.Name = "mnuFileEsci";
             mnuFileEsci.Size = new System.Drawing.Size(334, 24);
             mnuFileEsci.Text = "Esci";
@@ -305,7 +305,7 @@ namespace Enc
             // pictureBox1
             // 
             pictureBox1.Anchor = AnchorStyles.Left;
-            pictureBox1.Image = (System.Drawing.Image)Properties.Resources.user_32;
+            pictureBox1.Image = Properties.Resources.user_32;
             pictureBox1.Location = new System.Drawing.Point(1, 2);
             pictureBox1.Name = "pictureBox1";
             pictureBox1.Size = new System.Drawing.Size(32, 32);
@@ -344,7 +344,7 @@ namespace Enc
             this.Controls.Add(tlsMenu);
             this.Controls.Add(Label2);
             this.Controls.Add(menuStrip);
-            this.Icon = (System.Drawing.Icon)Properties.Resources.enc;
+            this.Icon = Properties.Resources.enc;
             this.Name = "frmMain";
             this.StartPosition = FormStartPosition.CenterScreen;
             this.Text = "Leggi ENC";

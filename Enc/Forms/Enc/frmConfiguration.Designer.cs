@@ -80,7 +80,7 @@ namespace Enc.Forms.Enc
             this.Controls.Add(btnSalva);
             this.Controls.Add(btnAnnulla);
             this.FormBorderStyle = FormBorderStyle.FixedDialog;
-            this.Icon = (System.Drawing.Icon)Properties.Resources.enc;
+            this.Icon = Properties.Resources.enc;
             this.MaximizeBox = false;
             this.MinimizeBox = false;
             this.Name = "frmConfiguration";

@@ -492,7 +492,7 @@ namespace Enc.Forms.Enc
             this.Controls.Add(grdFrontespizio);
             this.Controls.Add(tabQuadri);
             this.Controls.Add(btnChiudi);
-            this.Icon = (System.Drawing.Icon)Properties.Resources.enc;
+            this.Icon = Properties.Resources.enc;
             this.MinimumSize = new System.Drawing.Size(1016, 600);
             this.Name = "frmExploreData";
             this.StartPosition = FormStartPosition.CenterScreen;

@@ -34,7 +34,7 @@ namespace Enc.Forms.Enc
             // 
             // pictureBox1
             // 
-            pictureBox1.Image = (System.Drawing.Image)Properties.Resources.user_32;
+            pictureBox1.Image = Properties.Resources.user_32;
             pictureBox1.Location = new System.Drawing.Point(12, 12);
             pictureBox1.Name = "pictureBox1";
             pictureBox1.Size = new System.Drawing.Size(64, 64);
@@ -114,7 +114,7 @@ namespace Enc.Forms.Enc
             this.Controls.Add(btnAccedi);
             this.Controls.Add(btnEsci);
             this.FormBorderStyle = FormBorderStyle.FixedDialog;
-            this.Icon = (System.Drawing.Icon)Properties.Resources.enc;
+            this.Icon = Properties.Resources.enc;
             this.MaximizeBox = false;
             this.MinimizeBox = false;
             this.Name = "frmLogIn";

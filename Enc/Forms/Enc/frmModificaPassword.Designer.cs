@@ -124,7 +124,7 @@ namespace Enc.Forms.Enc
             this.Controls.Add(btnConferma);
             this.Controls.Add(btnAnnulla);
             this.FormBorderStyle = FormBorderStyle.FixedDialog;
-            this.Icon = (System.Drawing.Icon)Properties.Resources.enc;
+            this.Icon = Properties.Resources.enc;
             this.MaximizeBox = false;
             this.MinimizeBox = false;
             this.Name = "frmModificaPassword";
