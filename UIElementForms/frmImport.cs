@@ -303,20 +303,20 @@ namespace UIElement.Forms
                                 // Without this, the per-cell colours and fonts below would be
                                 // ignored.
                                 lav.UseItemStyleForSubItems = false;
-                                lav.SubItems[2].ForeColor = Color.Orange;
-                                lav.SubItems[0].Font = new Font(lav.Font, FontStyle.Bold);
-                                lav.SubItems[1].Font = new Font(lav.Font, FontStyle.Bold);
-                                lav.SubItems[2].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_STATE].ForeColor = Color.Orange;
+                                lav.SubItems[COL_FILENAME].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_PATH].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_STATE].Font = new Font(lav.Font, FontStyle.Bold);
                                 break;
 
                             case ImportState.Ok:
                                 // File ready
                                 lav = lstFileImport.Items.Add(new System.Windows.Forms.ListViewItem(new[] { fi.Name, fi.DirectoryName, "Non importato", "" }));
                                 lav.UseItemStyleForSubItems = false;
-                                lav.SubItems[2].ForeColor = Color.Blue;
-                                lav.SubItems[0].Font = new Font(lav.Font, FontStyle.Bold);
-                                lav.SubItems[1].Font = new Font(lav.Font, FontStyle.Bold);
-                                lav.SubItems[2].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_STATE].ForeColor = Color.Blue;
+                                lav.SubItems[COL_FILENAME].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_PATH].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_STATE].Font = new Font(lav.Font, FontStyle.Bold);
                                 break;
 
                             case ImportState.NotImportable:
@@ -324,10 +324,10 @@ namespace UIElement.Forms
                                 // FileImportabiliInLista and makes the worker skip it.
                                 lav = lstFileImport.Items.Add(new System.Windows.Forms.ListViewItem(new[] { fi.Name, fi.DirectoryName, "Impossibile importare il file: " + motivo, "-" }));
                                 lav.UseItemStyleForSubItems = false;
-                                lav.SubItems[2].ForeColor = Color.Red;
-                                lav.SubItems[0].Font = new Font(lav.Font, FontStyle.Bold);
-                                lav.SubItems[1].Font = new Font(lav.Font, FontStyle.Bold);
-                                lav.SubItems[2].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_STATE].ForeColor = Color.Red;
+                                lav.SubItems[COL_FILENAME].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_PATH].Font = new Font(lav.Font, FontStyle.Bold);
+                                lav.SubItems[COL_STATE].Font = new Font(lav.Font, FontStyle.Bold);
                                 break;
                         }
                     }
