@@ -44,10 +44,10 @@ namespace Enc
             mnuFileConfigurazioneIniziale = new ToolStripMenuItem();
             mnuFileConfigurazioneCollegamentoProdotti = new ToolStripMenuItem();
             mnuFileBackupDatabase = new ToolStripMenuItem();
-            ToolStripMenuItem1 = new ToolStripMenuItem();
+            mnuFileApriCartellaDatabase = new ToolStripMenuItem();
             configurazioneSistemaToolStripMenuItem = new ToolStripMenuItem();
             mnuFileEsci = new ToolStripMenuItem();
-            toolStripMenuItem2 = new ToolStripMenuItem();
+            mnuSicurezza = new ToolStripMenuItem();
             cambioPasswordToolStripMenuItem = new ToolStripMenuItem();
             tlsiLicenza = new ToolStripMenuItem();
             Label2 = new Label();
@@ -76,7 +76,7 @@ namespace Enc
             // PictureBox2
             // 
             PictureBox2.Dock = DockStyle.Top;
-            PictureBox2.Image = (System.Drawing.Image)Properties.Resources.anutelmain;
+            PictureBox2.Image = Properties.Resources.anutelmain;
             PictureBox2.Location = new System.Drawing.Point(0, 103);
             PictureBox2.Name = "PictureBox2";
             PictureBox2.Size = new System.Drawing.Size(1237, 126);
@@ -117,7 +117,7 @@ namespace Enc
             // 
             // btnEsploraDati
             // 
-            btnEsploraDati.Image = (System.Drawing.Image)Properties.Resources.Search_64;
+            btnEsploraDati.Image = Properties.Resources.Search_64;
             btnEsploraDati.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnEsploraDati.Name = "btnEsploraDati";
             btnEsploraDati.Size = new System.Drawing.Size(92, 72);
@@ -128,7 +128,7 @@ namespace Enc
             // 
             // btnImportFlussi
             // 
-            btnImportFlussi.Image = (System.Drawing.Image)Properties.Resources.fileimport_64;
+            btnImportFlussi.Image = Properties.Resources.fileimport_64;
             btnImportFlussi.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnImportFlussi.Name = "btnImportFlussi";
             btnImportFlussi.Size = new System.Drawing.Size(95, 72);
@@ -140,7 +140,7 @@ namespace Enc
             // 
             // btnRiepilogoFlussi
             // 
-            btnRiepilogoFlussi.Image = (System.Drawing.Image)Properties.Resources.docs2_1st_important_64;
+            btnRiepilogoFlussi.Image = Properties.Resources.docs2_1st_important_64;
             btnRiepilogoFlussi.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnRiepilogoFlussi.Name = "btnRiepilogoFlussi";
             btnRiepilogoFlussi.Size = new System.Drawing.Size(115, 72);
@@ -151,7 +151,7 @@ namespace Enc
             // 
             // btnControllaAggiornamenti
             // 
-            btnControllaAggiornamenti.Image = (System.Drawing.Image)Properties.Resources.update;
+            btnControllaAggiornamenti.Image = Properties.Resources.update;
             btnControllaAggiornamenti.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnControllaAggiornamenti.Name = "btnControllaAggiornamenti";
             btnControllaAggiornamenti.Size = new System.Drawing.Size(176, 72);
@@ -162,7 +162,7 @@ namespace Enc
             // 
             // btnSuggerimenti
             // 
-            btnSuggerimenti.Image = (System.Drawing.Image)Properties.Resources.MisanorIcona;
+            btnSuggerimenti.Image = Properties.Resources.MisanorIcona;
             btnSuggerimenti.ImageTransparentColor = System.Drawing.Color.Magenta;
             btnSuggerimenti.Name = "btnSuggerimenti";
             btnSuggerimenti.Size = new System.Drawing.Size(102, 72);
@@ -174,7 +174,7 @@ namespace Enc
             // menuStrip
             // 
             menuStrip.BackColor = System.Drawing.SystemColors.Control;
-            menuStrip.Items.AddRange(new ToolStripItem[] { mnuFile, toolStripMenuItem2, tlsiLicenza, mnuInfo });
+            menuStrip.Items.AddRange(new ToolStripItem[] { mnuFile, mnuSicurezza, tlsiLicenza, mnuInfo });
             menuStrip.Location = new System.Drawing.Point(0, 0);
             menuStrip.Name = "menuStrip";
             menuStrip.Size = new System.Drawing.Size(1237, 28);
@@ -183,14 +183,14 @@ namespace Enc
             // 
             // mnuFile
             // 
-            mnuFile.DropDownItems.AddRange(new ToolStripItem[] { mnuFileConfigurazioneIniziale, mnuFileConfigurazioneCollegamentoProdotti, mnuFileBackupDatabase, ToolStripMenuItem1, configurazioneSistemaToolStripMenuItem, mnuFileEsci });
+            mnuFile.DropDownItems.AddRange(new ToolStripItem[] { mnuFileConfigurazioneIniziale, mnuFileConfigurazioneCollegamentoProdotti, mnuFileBackupDatabase, mnuFileApriCartellaDatabase, configurazioneSistemaToolStripMenuItem, mnuFileEsci });
             mnuFile.Name = "mnuFile";
             mnuFile.Size = new System.Drawing.Size(44, 24);
             mnuFile.Text = "File";
             // 
             // mnuFileConfigurazioneIniziale
             // 
-            mnuFileConfigurazioneIniziale.Image = (System.Drawing.Image)Properties.Resources.Database_1_64x64;
+            mnuFileConfigurazioneIniziale.Image = Properties.Resources.Database_1_64x64;
             mnuFileConfigurazioneIniziale.Name = "mnuFileConfigurazioneIniziale";
             mnuFileConfigurazioneIniziale.Size = new System.Drawing.Size(334, 24);
             mnuFileConfigurazioneIniziale.Text = "Configurazione iniziale";
@@ -210,12 +210,12 @@ namespace Enc
             mnuFileBackupDatabase.Text = "Backup Database";
             mnuFileBackupDatabase.Click += new System.EventHandler(mnuFileBackupDatabase_Click);
             // 
-            // ToolStripMenuItem1
+            // mnuFileApriCartellaDatabase
             // 
-            ToolStripMenuItem1.Name = "ToolStripMenuItem1";
-            ToolStripMenuItem1.Size = new System.Drawing.Size(334, 24);
-            ToolStripMenuItem1.Text = "Apri cartella Database";
-            ToolStripMenuItem1.Click += new System.EventHandler(ToolStripMenuItem1_Click);
+            mnuFileApriCartellaDatabase.Name = "mnuFileApriCartellaDatabase";
+            mnuFileApriCartellaDatabase.Size = new System.Drawing.Size(334, 24);
+            mnuFileApriCartellaDatabase.Text = "Apri cartella Database";
+            mnuFileApriCartellaDatabase.Click += new System.EventHandler(mnuFileApriCartellaDatabase_Click);
             // 
             // configurazioneSistemaToolStripMenuItem
             // 
@@ -226,18 +226,18 @@ namespace Enc
             // 
             // mnuFileEsci
             // 
-            mnuFileEsci.Image = (System.Drawing.Image)Properties.Resources.ErrorCircle_64;
+            mnuFileEsci.Image = Properties.Resources.ErrorCircle_64;
             mnuFileEsci.Name = "mnuFileEsci";
             mnuFileEsci.Size = new System.Drawing.Size(334, 24);
             mnuFileEsci.Text = "Esci";
             mnuFileEsci.Click += new System.EventHandler(mnuFileEsci_Click);
             // 
-            // toolStripMenuItem2
+            // mnuSicurezza
             // 
-            toolStripMenuItem2.DropDownItems.AddRange(new ToolStripItem[] { cambioPasswordToolStripMenuItem });
-            toolStripMenuItem2.Name = "toolStripMenuItem2";
-            toolStripMenuItem2.Size = new System.Drawing.Size(83, 24);
-            toolStripMenuItem2.Text = "Sicurezza";
+            mnuSicurezza.DropDownItems.AddRange(new ToolStripItem[] { cambioPasswordToolStripMenuItem });
+            mnuSicurezza.Name = "mnuSicurezza";
+            mnuSicurezza.Size = new System.Drawing.Size(83, 24);
+            mnuSicurezza.Text = "Sicurezza";
             // 
             // cambioPasswordToolStripMenuItem
             // 
@@ -305,7 +305,7 @@ namespace Enc
             // pictureBox1
             // 
             pictureBox1.Anchor = AnchorStyles.Left;
-            pictureBox1.Image = (System.Drawing.Image)Properties.Resources.user_32;
+            pictureBox1.Image = Properties.Resources.user_32;
             pictureBox1.Location = new System.Drawing.Point(1, 2);
             pictureBox1.Name = "pictureBox1";
             pictureBox1.Size = new System.Drawing.Size(32, 32);
@@ -344,7 +344,7 @@ namespace Enc
             this.Controls.Add(tlsMenu);
             this.Controls.Add(Label2);
             this.Controls.Add(menuStrip);
-            this.Icon = (System.Drawing.Icon)Properties.Resources.enc;
+            this.Icon = Properties.Resources.enc;
             this.Name = "frmMain";
             this.StartPosition = FormStartPosition.CenterScreen;
             this.Text = "Leggi ENC";
@@ -378,7 +378,7 @@ namespace Enc
         internal ToolStripMenuItem mnuFileConfigurazioneIniziale;
         internal ToolStripMenuItem mnuFileConfigurazioneCollegamentoProdotti;
         internal ToolStripMenuItem mnuFileBackupDatabase;
-        internal ToolStripMenuItem ToolStripMenuItem1;
+        internal ToolStripMenuItem mnuFileApriCartellaDatabase;
         internal ToolStripMenuItem mnuFileEsci;
         internal ToolStripMenuItem mnuInfo;
         internal ToolStripMenuItem mnuInfoVersione;
@@ -392,7 +392,7 @@ namespace Enc
         internal Label lblDescrizioneLogIn;
         internal Label Label1;
         private ToolStripMenuItem tlsiLicenza;
-        private ToolStripMenuItem toolStripMenuItem2;
+        private ToolStripMenuItem mnuSicurezza;
         private ToolStripMenuItem cambioPasswordToolStripMenuItem;
     }
 }
