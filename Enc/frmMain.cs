@@ -141,8 +141,7 @@ namespace Enc
 
         private void mnuInfoProgramma_Click(object sender, EventArgs e)
         {
-            int intVersione = 1;
-            var frm = new frmInfoVersione(intVersione.ToString(), "0", "0", "NOVITA E MODIFICHE VERSIONI:\n\n1.0.0\n-Rilascio versione") { Icon = Properties.Resources.enc };
+            var frm = new frmInfoVersione("1", "0", "0", "NOVITA E MODIFICHE VERSIONI:\n\n1.0.0\n-Rilascio versione") { Icon = Properties.Resources.enc };
             frm.ShowDialog();
         }
 
